@@ -1,0 +1,8 @@
+namespace Weltezo.Personality
+{
+    // TEMP: owner adds this
+    public partial class ModeAttribute
+    {
+        public Attribute RootAttribute { get; set; }
+    }
+}
