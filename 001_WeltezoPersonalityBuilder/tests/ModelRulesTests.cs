@@ -109,6 +109,23 @@ namespace Weltezo.Personality.Builder.Tests
         }
 
         [Fact]
+        public void ConditionEvaluatesItsIfTermsAndRefusesABadOne()
+        {
+            var attribute = MakeAttribute(null, 1, 2);
+            var condition = new Condition(attribute) { If = "'7'==2||'Gobo1Rot'==5" };
+            condition.Add(attribute.Functions[1]);
+            attribute.Conditions.Add(condition);
+
+            Assert.Equal(new[] { "7", "Gobo1Rot" }, condition.GetConditionAttributes());
+            Assert.True(condition.Execute(key => key == "Gobo1Rot" ? 5 : 0));
+            Assert.False(condition.Execute(key => 3));
+            Assert.Equal(new[] { condition }, attribute.Conditions.FindFromFunction(2));
+            Assert.Empty(attribute.Conditions.FindFromFunction(1));
+            condition.If = "'7'=2";
+            Assert.Throws<FormatException>(() => condition.Execute(key => 2));
+        }
+
+        [Fact]
         public void AttributeXmlReadsBackWithItsConditionAndSwatch()
         {
             var fixture = new Fixture();
