@@ -1,9 +1,12 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Drawing;
+using System.Globalization;
+using System.Linq;
 using System.Xml;
 using System.Xml.XPath;
-using Weltezo.Personality.Conditions;
+using Weltezo.Personality.Validation;
 
 namespace Weltezo.Personality
 {
@@ -12,13 +15,381 @@ namespace Weltezo.Personality
     /// </summary>
     public partial class PaletteGroup : BindingList<Palette>, IFixtureElement, INotifyPropertyChanged
     {
-        public string Name { get; set; }
+        private string name = string.Empty;
+
+        public PaletteGroup(Fixture parent)
+        {
+            Parent = parent;
+        }
+
+        public PaletteGroup(PaletteGroup source, Fixture parent)
+            : this(parent)
+        {
+            name = source.Name;
+            foreach (Palette palette in source)
+            {
+                Add(new Palette(this, palette));
+            }
+        }
+
+        [Category("General")]
+        public string Name
+        {
+            get { return name; }
+            set
+            {
+                string old = name;
+                value = value ?? string.Empty;
+                if (old != value)
+                {
+                    name = value;
+                    OnPropertyChanged(new PersonalityPropertyChangedEventArgs<string>("Name", old, value));
+                }
+            }
+        }
+
+        /// <summary>
+        /// The fixture the group belongs to; null for a template.
+        /// </summary>
+        [Browsable(false)]
+        public object Parent { get; set; }
+
+        internal Fixture Fixture
+        {
+            get { return Parent as Fixture; }
+        }
+
         public event PropertyChangedEventHandler PropertyChanged;
-        public static PaletteGroup FromXml(Fixture parent, XPathNavigator node) { throw new NotImplementedException(); }
+
+        private void OnPropertyChanged(PropertyChangedEventArgs e)
+        {
+            var handler = PropertyChanged;
+            if (handler != null)
+            {
+                handler(this, e);
+            }
+            if (Fixture != null)
+            {
+                Fixture.OnElementChanged();
+            }
+        }
+
+        protected override void OnListChanged(ListChangedEventArgs e)
+        {
+            base.OnListChanged(e);
+            if (Fixture != null && e.ListChangedType != ListChangedType.ItemChanged)
+            {
+                Fixture.OnElementChanged();
+            }
+        }
+
+        public override string ToString()
+        {
+            return Name;
+        }
+
+        public static PaletteGroup FromXml(Fixture parent, XPathNavigator node)
+        {
+            var group = new PaletteGroup(parent);
+            group.name = XmlForm.Text(node, "Name");
+            foreach (XPathNavigator child in node.SelectChildren("Palette", string.Empty))
+            {
+                Palette palette = ParseResults.Try(() => Palette.FromXml(group, child));
+                if (palette != null)
+                {
+                    group.Add(palette);
+                }
+            }
+            return group;
+        }
+
+        public void WriteXml(XmlWriter writer)
+        {
+            writer.WriteStartElement("PaletteGroup");
+            XmlForm.Write(writer, "Name", Name);
+            foreach (Palette palette in this)
+            {
+                palette.WriteXml(writer);
+            }
+            writer.WriteEndElement();
+        }
     }
 
+    /// <summary>
+    /// A palette: attributes set to functions, recalled together.
+    /// </summary>
     public partial class Palette : FixtureElement
     {
-        public override void WriteXml(XmlWriter writer) { throw new NotImplementedException(); }
+        private int number;
+        private int id;
+
+        private Palette(PaletteGroup group)
+        {
+            Parent = group;
+            Code = new PaletteCode(this);
+        }
+
+        /// <summary>
+        /// A palette named after function that sets its attribute to it at level, with the next
+        /// free id of the group.
+        /// </summary>
+        public Palette(PaletteGroup group, Function function, int level)
+            : this(group)
+        {
+            Name = function.Name;
+            id = group.Count == 0 ? 1 : group.Max(palette => palette.Id) + 1;
+            AddFunction(function, level);
+        }
+
+        public Palette(PaletteGroup group, Palette source)
+            : this(group)
+        {
+            Name = source.Name;
+            number = source.number;
+            id = source.id;
+            foreach (PaletteSet set in source.Code)
+            {
+                Code.Add(new PaletteSet(this, set));
+            }
+        }
+
+        [Category("General")]
+        public int Number
+        {
+            get { return number; }
+            set { SetField(ref number, value, "Number"); }
+        }
+
+        [Category("General")]
+        public int Id
+        {
+            get { return id; }
+            set { SetField(ref id, value, "Id"); }
+        }
+
+        /// <summary>
+        /// The settings of the palette, one an attribute.
+        /// </summary>
+        [Browsable(false)]
+        public PaletteCode Code { get; private set; }
+
+        public void AddFunction(Function function)
+        {
+            AddFunction(function, 0);
+        }
+
+        public void AddFunction(Function function, int level)
+        {
+            Code.Add(function, level);
+        }
+
+        /// <summary>
+        /// The fixture of the palette's group, which the Parent chain does not reach.
+        /// </summary>
+        internal Fixture GroupFixture
+        {
+            get
+            {
+                var group = Parent as PaletteGroup;
+                return group == null ? null : group.Fixture;
+            }
+        }
+
+        protected override void OnPropertyChanged(PropertyChangedEventArgs e)
+        {
+            base.OnPropertyChanged(e);
+            if (GroupFixture != null)
+            {
+                GroupFixture.OnElementChanged();
+            }
+        }
+
+        public static Palette FromXml(PaletteGroup parent, XPathNavigator node)
+        {
+            var palette = new Palette(parent);
+            palette.Name = XmlForm.Text(node, "Name");
+            palette.id = XmlForm.Int(node, "Id");
+            palette.number = XmlForm.Int(node, "Number");
+            foreach (XPathNavigator child in node.SelectChildren("PaletteSet", string.Empty))
+            {
+                PaletteSet set = ParseResults.Try(() => PaletteSet.FromXml(palette, child));
+                if (set != null)
+                {
+                    palette.Code.Add(set);
+                }
+            }
+            return palette;
+        }
+
+        public override void WriteXml(XmlWriter writer)
+        {
+            writer.WriteStartElement("Palette");
+            XmlForm.Write(writer, "Name", Name);
+            XmlForm.Write(writer, "Id", Id);
+            XmlForm.Write(writer, "Number", Number);
+            Code.WriteXml(writer);
+            writer.WriteEndElement();
+        }
+    }
+
+    /// <summary>
+    /// The settings of a palette (Palette.Code).
+    /// </summary>
+    public class PaletteCode : ElementList<PaletteSet>
+    {
+        public PaletteCode(Palette owner)
+            : base(owner)
+        {
+        }
+
+        /// <summary>
+        /// Sets function's attribute to function at level, in place of an earlier setting of
+        /// that attribute. A null function (none found) adds nothing.
+        /// </summary>
+        public void Add(Function function, int level)
+        {
+            if (function == null)
+            {
+                return;
+            }
+            var set = new PaletteSet((Palette)Owner, function, level);
+            PaletteSet earlier = this.FirstOrDefault(s => s.AttributeId == set.AttributeId);
+            if (earlier == null)
+            {
+                Add(set);
+            }
+            else
+            {
+                this[IndexOf(earlier)] = set;
+            }
+        }
+
+        /// <summary>
+        /// The colour of the first setting whose function has one; Color.Empty when none has.
+        /// </summary>
+        public Color GetColor()
+        {
+            PaletteSet set = this.FirstOrDefault(s => s.Colour.HasValue);
+            return set == null ? Color.Empty : set.Colour.Value;
+        }
+
+        protected override void OnListChanged(ListChangedEventArgs e)
+        {
+            base.OnListChanged(e);
+            Fixture fixture = ((Palette)Owner).GroupFixture;
+            if (fixture != null && e.ListChangedType != ListChangedType.ItemChanged)
+            {
+                fixture.OnElementChanged();
+            }
+        }
+    }
+
+    /// <summary>
+    /// One setting of a palette: an attribute, by id, set to one of its functions at a level.
+    /// </summary>
+    public partial class PaletteSet : FixtureElement
+    {
+        private int attributeId = -1;
+        private int functionId = -1;
+        private int level;
+
+        private PaletteSet(Palette parent)
+        {
+            Parent = parent;
+        }
+
+        internal PaletteSet(Palette parent, Function function, int level)
+            : this(parent)
+        {
+            var attribute = function.Parent as Attribute;
+            Name = attribute == null ? function.Name : attribute.Name + ": " + function.Name;
+            attributeId = attribute == null ? -1 : attribute.Id;
+            functionId = function.Id;
+            this.level = level;
+            Colour = function.GetColor();
+        }
+
+        internal PaletteSet(Palette parent, PaletteSet source)
+            : this(parent)
+        {
+            Name = source.Name;
+            attributeId = source.attributeId;
+            functionId = source.functionId;
+            level = source.level;
+            Colour = source.Colour;
+        }
+
+        [Category("General")]
+        public int AttributeId
+        {
+            get { return attributeId; }
+            set { SetField(ref attributeId, value, "AttributeId"); }
+        }
+
+        [Category("General")]
+        public int FunctionId
+        {
+            get { return functionId; }
+            set { SetField(ref functionId, value, "FunctionId"); }
+        }
+
+        [Category("General")]
+        public int Level
+        {
+            get { return level; }
+            set { SetField(ref level, value, "Level"); }
+        }
+
+        /// <summary>
+        /// The colour of the function when it was set, kept so that a template palette has it.
+        /// </summary>
+        internal Color? Colour { get; private set; }
+
+        protected override void OnPropertyChanged(PropertyChangedEventArgs e)
+        {
+            base.OnPropertyChanged(e);
+            var palette = Parent as Palette;
+            if (palette != null && palette.GroupFixture != null)
+            {
+                palette.GroupFixture.OnElementChanged();
+            }
+        }
+
+        public static PaletteSet FromXml(Palette parent, XPathNavigator node)
+        {
+            var set = new PaletteSet(parent);
+            set.Name = XmlForm.Text(node, "Name");
+            set.attributeId = XmlForm.Int(node, "AttributeId", -1);
+            set.functionId = XmlForm.Int(node, "FunctionId", -1);
+            set.level = XmlForm.Int(node, "Level");
+            string colour = XmlForm.Text(node, "Colour", null);
+            if (colour != null)
+            {
+                string[] parts = colour.Split(',');
+                try
+                {
+                    set.Colour = Color.FromArgb(int.Parse(parts[0], CultureInfo.InvariantCulture), int.Parse(parts[1], CultureInfo.InvariantCulture), int.Parse(parts[2], CultureInfo.InvariantCulture));
+                }
+                catch (Exception ex)
+                {
+                    throw new FormatException(string.Format("Colour \"{0}\" of PaletteSet \"{1}\" is not \"red,green,blue\"", colour, set.Name), ex);
+                }
+            }
+            return set;
+        }
+
+        public override void WriteXml(XmlWriter writer)
+        {
+            writer.WriteStartElement("PaletteSet");
+            XmlForm.Write(writer, "Name", Name);
+            XmlForm.Write(writer, "AttributeId", AttributeId);
+            XmlForm.Write(writer, "FunctionId", FunctionId);
+            XmlForm.Write(writer, "Level", Level);
+            if (Colour.HasValue)
+            {
+                XmlForm.Write(writer, "Colour", string.Format(CultureInfo.InvariantCulture, "{0},{1},{2}", Colour.Value.R, Colour.Value.G, Colour.Value.B));
+            }
+            writer.WriteEndElement();
+        }
     }
 }
