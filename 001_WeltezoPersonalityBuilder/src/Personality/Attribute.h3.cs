@@ -7,7 +7,6 @@ namespace Weltezo.Personality
     public partial class Attribute
     {
         public int Id { get; set; }
-        public string Group { get; set; }
         public ResolutionValues MaxResolution { get; set; }
     }
 
