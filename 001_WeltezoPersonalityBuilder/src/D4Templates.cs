@@ -79,11 +79,15 @@ namespace Weltezo.Personality.Builder
         }
 
         /// <summary>
-        /// Built once, the first time this type is touched, from the Templates folder beside the
+        /// Built once, the first time it is read, from the Templates folder beside the
         /// executable; a missing folder shows the warning box at that moment and leaves every list
         /// empty.
         /// </summary>
-        public static readonly D4Templates DefaultTemplates = new D4Templates(new DirectoryInfo(Application.StartupPath + @"\Templates\"));
+        public static D4Templates DefaultTemplates
+        {
+            get { return _DefaultTemplates ?? (_DefaultTemplates = new D4Templates(new DirectoryInfo(Application.StartupPath + @"\Templates\"))); }
+        }
+        private static D4Templates _DefaultTemplates;
 
         /// <summary>
         /// Loading happens in the constructor, so every list is complete when the constructor

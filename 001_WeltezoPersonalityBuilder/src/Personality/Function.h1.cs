@@ -7,5 +7,6 @@ namespace Weltezo.Personality
         public int DMXEnd { get; set; }
         public int RangeStart { get; set; }
         public int RangeEnd { get; set; }
+        public System.Drawing.Color? GetColor() { throw new System.NotImplementedException(); }
     }
 }
