@@ -58,7 +58,7 @@ namespace Weltezo.Personality.Builder.Tests
                 "<Attribute Id=\"1\" Name=\"Dimmer\" Group=\"Intensity\">" +
                 "<Function Id=\"1\" Name=\"Closed\" DMXStart=\"0\" DMXEnd=\"0\" />" +
                 "<Function Id=\"2\" Name=\"Open\" DMXStart=\"1\" DMXEnd=\"255\" />" +
-                "<Condition Name=\"When open\" If=\"'1'==2\"><Function Id=\"3\" Name=\"Full\" DMXStart=\"255\" DMXEnd=\"255\" /></Condition>" +
+                "<Condition Name=\"When open\" If=\"'1'==2\" />" +
                 "</Attribute>" +
                 "<Mode Name=\"Standard\"><ModeAttribute Id=\"1\" ChannelOffset=\"1\" />" +
                 "<ModeCell Name=\"Cell 1\" ChannelOffset=\"1\" /></Mode>" +

@@ -200,7 +200,8 @@ namespace Weltezo.Personality
             try
             {
                 XPathDocument document;
-                using (XmlReader reader = XmlReader.Create(path, new XmlReaderSettings { DtdProcessing = DtdProcessing.Ignore, XmlResolver = null }))
+                using (Stream stream = File.OpenRead(path))
+                using (XmlReader reader = XmlReader.Create(stream, new XmlReaderSettings { DtdProcessing = DtdProcessing.Ignore, XmlResolver = null }))
                 {
                     document = new XPathDocument(reader, XmlSpace.None);
                 }
@@ -277,7 +278,8 @@ namespace Weltezo.Personality
         /// </summary>
         public void Save(bool a, bool b, bool c)
         {
-            using (XmlWriter writer = XmlWriter.Create(FileName, new XmlWriterSettings { Indent = true, Encoding = new UTF8Encoding(false) }))
+            using (Stream stream = File.Create(FileName))
+            using (XmlWriter writer = XmlWriter.Create(stream, new XmlWriterSettings { Indent = true, Encoding = new UTF8Encoding(false) }))
             {
                 writer.WriteStartDocument();
                 WriteXml(writer);
