@@ -46,8 +46,6 @@ namespace Weltezo.Personality.Builder.Tests
             Assert.All(templates.CFunctions, f => Assert.NotNull(f.GetColor()));
         }
 
-        // Passes once the Attribute, Function, Condition, Mode, Macro and Palette readers and
-        // writers are in; the XML below is the plain form they share.
         [Fact]
         public void ASavedFixtureLoadsBackEqual()
         {
@@ -58,12 +56,12 @@ namespace Weltezo.Personality.Builder.Tests
                 "<Attribute Id=\"1\" Name=\"Dimmer\" Group=\"Intensity\">" +
                 "<Function Id=\"1\" Name=\"Closed\" DMXStart=\"0\" DMXEnd=\"0\" />" +
                 "<Function Id=\"2\" Name=\"Open\" DMXStart=\"1\" DMXEnd=\"255\" />" +
-                "<Condition Name=\"When open\" If=\"'1'==2\" />" +
+                "<Condition Name=\"When open\" If=\"'1'==2\" Functions=\"2\" />" +
                 "</Attribute>" +
-                "<Mode Name=\"Standard\"><ModeAttribute Id=\"1\" ChannelOffset=\"1\" />" +
-                "<ModeCell Name=\"Cell 1\" ChannelOffset=\"1\" /></Mode>" +
-                "<Macro Name=\"Lamp On\"><MacroStep Name=\"Step 1\" /></Macro>" +
-                "<PaletteGroup Name=\"Intensity\"><Palette Id=\"1\" Number=\"1\" Name=\"Full\" /></PaletteGroup>" +
+                "<Mode Name=\"Standard\"><Attributes><ModeAttribute Attribute=\"1\" ChannelOffset=\"1\" /></Attributes>" +
+                "<ModeCell Name=\"Cell 1\" ModeName=\"Standard\" ChannelOffset=\"2\"><AttributeLink Name=\"Link\" AttributeId=\"1\" /></ModeCell></Mode>" +
+                "<Macro Name=\"Lamp On\"><MacroStep Name=\"Step 1\" AttributeId=\"1\" FunctionId=\"2\" /></Macro>" +
+                "<PaletteGroup Name=\"Intensity\"><Palette Id=\"1\" Number=\"1\" Name=\"Full\"><PaletteSet AttributeId=\"1\" FunctionId=\"2\" Level=\"100\" /></Palette></PaletteGroup>" +
                 "</Fixture>");
             var first = new Fixture();
             Assert.Empty(first.Load(source));
@@ -75,7 +73,7 @@ namespace Weltezo.Personality.Builder.Tests
 
             string written = Xml(first);
             Assert.Equal(written, Xml(second));
-            foreach (string element in new[] { "<History", "<Function", "<Condition", "<ModeCell", "<MacroStep", "<Palette " })
+            foreach (string element in new[] { "<History", "<Function", "<Condition", "<ModeAttribute", "<AttributeLink", "<MacroStep", "<PaletteSet" })
             {
                 Assert.Contains(element, written);
             }
