@@ -240,9 +240,9 @@ namespace Weltezo.Personality.Builder.Helpers
                 var serializedResource = (FixtureResourceItem)function.SwatchImage.Resource;
                 icon = new Bitmap(new MemoryStream(serializedResource.Data));
                 lookupName = AddIcon(icon);
-                swatchLookup[function.Swatch] = lookupName;
+                swatchLookup[function.SwatchImage.ResourceId] = lookupName;
             }
-            else
+            else if (String.IsNullOrEmpty(lookupName))
             {
                 lookupName = "Function";
             }

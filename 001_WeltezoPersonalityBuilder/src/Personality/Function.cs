@@ -177,6 +177,7 @@ namespace Weltezo.Personality
         /// Colour as "r,g,b"; null when the function has none.
         /// </summary>
         [Category("General")]
+        [Editor(typeof(ColourEditer), typeof(System.Drawing.Design.UITypeEditor))]
         public string Colour
         {
             get { return colour; }
