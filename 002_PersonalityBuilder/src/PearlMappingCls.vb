@@ -236,7 +236,7 @@ Public Class PearlMappingCls
             _Mapping(index).Bank = 0
             _Mapping(index).Wheel = 0
             _Mapping(index).Channel = PearlAttrBank.PearlChannelType.LTP
-            _Mapping(index).Attribute = "0"
+            _Mapping(index).Attribute = PearlAttrBank.PearlAttributesType.Uncategorized
             _Mapping(index).Inverted = False
         Next
         If MappingFile.Exists Then

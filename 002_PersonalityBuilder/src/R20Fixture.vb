@@ -237,9 +237,8 @@ Friend Class R20Attribute
             _Page = (Val(Attrib(0)) - 1) \ 10 + 1
             _Wheel = IIf(Val(Attrib(1)) = 61, 2, 1)
 
-            ' Only page 2 is rebased, e.g. 14 gives bank 4. Other pages keep the raw number, so 21
-            ' stays 21.
-            _Bank = IIf(_Page = 2, Val(Attrib(0)) - 10, Val(Attrib(0)))
+            ' Each page is rebased, e.g. 14 gives bank 4 and 21 gives bank 1.
+            _Bank = Val(Attrib(0)) - 10 * (_Page - 1)
 
         End If
 
