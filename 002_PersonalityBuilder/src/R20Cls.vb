@@ -137,6 +137,8 @@ Public Class R20Cls
                 Integer.TryParse(P(9), Locate) And Integer.TryParse(P(10), Highlight) And Integer.TryParse(P(11), Lowlight)) Then
 
                 RaiseEvent LoadError("DMX", "Line " & LineNo & " can not be read: " & Line)
+                ' A fine channel after it is not the channel of the attribute before.
+                Previous = Nothing
 
             ElseIf Bank = 0 Then
 

@@ -17,4 +17,16 @@ Public Class PearlMappingTests
             Assert.Equal(PearlMappingCls.PearlAttrBank.PearlAttributesType.Uncategorized, Map(Index).Attribute)
         Next
     End Sub
+
+    <Fact>
+    Public Sub ASlotTheFileLeavesOutIsUncategorized()
+        Dim MapFile As New FileInfo(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".xml"))
+        File.WriteAllText(MapFile.FullName, "<Mapping><Wheel Index=""5"" Bank=""3"" /></Mapping>")
+        Dim Map As New PearlMappingCls
+
+        Map.Load(MapFile)
+
+        Assert.Equal(PearlMappingCls.PearlAttrBank.PearlAttributesType.Uncategorized, Map(5).Attribute)
+        Assert.Equal("0", Map(6).AttributeShort)
+    End Sub
 End Class
