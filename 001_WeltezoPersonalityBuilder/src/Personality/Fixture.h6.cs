@@ -1,0 +1,12 @@
+namespace Weltezo.Personality
+{
+    public partial class Fixture
+    {
+        // TEMP: owner adds this
+        public Fixture(Fixture source)
+            : this()
+        {
+            Name = source.Name;
+        }
+    }
+}

@@ -1,0 +1,53 @@
+Imports System.Reflection
+Imports System.Xml.Linq
+Imports Personality_Builder
+Imports Weltezo.Personality
+
+Public Class DebugPersonalityTests
+    Private ReadOnly DebugFile As String = Path.Combine(Path.GetTempPath(), "PersonalityDebug.d4")
+    Private ReadOnly Events As New List(Of String)
+
+    Private Function NewDebug() As DebugPersonalityCls
+        PersonalityHelper.DebugApplication = Path.Combine(Path.GetDirectoryName(GetType(DebugPersonalityTests).Assembly.Location), "Desk.exe")
+        Dim Debug As New DebugPersonalityCls
+        AddHandler Debug.Started, Sub() Events.Add("Started")
+        AddHandler Debug.Stopped, Sub() Events.Add("Stopped")
+        Return Debug
+    End Function
+
+    <Fact>
+    Public Sub StartRunsTheDeskOnACopyReloadRewritesItAndDStopEndsIt()
+        Dim Debug = NewDebug()
+        Dim Fixture As New Fixture With {.Name = "Spot 1", .FileName = "user.d4"}
+
+        Debug.Start(Fixture)
+        Assert.True(Debug.Debugging)
+        Assert.Equal("Spot 1", XDocument.Load(DebugFile).Root.Attribute("Name").Value)
+        Assert.Equal("user.d4", Fixture.FileName)
+
+        Fixture.Name = "Spot 2"
+        Debug.Reload(Fixture)
+        Assert.Equal("Spot 2", XDocument.Load(DebugFile).Root.Attribute("Name").Value)
+
+        Debug.DStop()
+        Assert.False(Debug.Debugging)
+        Assert.Equal({"Started", "Stopped"}, Events)
+    End Sub
+
+    <Fact>
+    Public Sub RefreshNoticesADeskThatEndedByItself()
+        Dim Debug = NewDebug()
+        Debug.Start(New Fixture With {.Name = "Spot 1"})
+        Debug.Refresh()
+        Assert.True(Debug.Debugging)
+
+        ' The desk is closed from outside, as its user would.
+        Dim Desk As Process = GetType(DebugPersonalityCls).GetField("_Desk", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Debug)
+        Desk.Kill()
+        Desk.WaitForExit()
+        Debug.Refresh()
+
+        Assert.False(Debug.Debugging)
+        Assert.Equal({"Started", "Stopped"}, Events)
+    End Sub
+End Class
