@@ -8,11 +8,15 @@ Public Class DebugPersonalityTests
     Private ReadOnly Events As New List(Of String)
 
     Private Function NewDebug() As DebugPersonalityCls
-        PersonalityHelper.DebugApplication = Path.Combine(Path.GetDirectoryName(GetType(DebugPersonalityTests).Assembly.Location), "Desk.exe")
+        PersonalityHelper.DebugApplication = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Desk.exe")
         Dim Debug As New DebugPersonalityCls
         AddHandler Debug.Started, Sub() Events.Add("Started")
         AddHandler Debug.Stopped, Sub() Events.Add("Stopped")
         Return Debug
+    End Function
+
+    Private Shared Function Desk(Debug As DebugPersonalityCls) As Process
+        Return GetType(DebugPersonalityCls).GetField("_Desk", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Debug)
     End Function
 
     <Fact>
@@ -24,6 +28,7 @@ Public Class DebugPersonalityTests
         Assert.True(Debug.Debugging)
         Assert.Equal("Spot 1", XDocument.Load(DebugFile).Root.Attribute("Name").Value)
         Assert.Equal("user.d4", Fixture.FileName)
+        Dim DeskId = Desk(Debug).Id
 
         Fixture.Name = "Spot 2"
         Debug.Reload(Fixture)
@@ -31,6 +36,7 @@ Public Class DebugPersonalityTests
 
         Debug.DStop()
         Assert.False(Debug.Debugging)
+        Assert.Throws(Of ArgumentException)(Function() Process.GetProcessById(DeskId))
         Assert.Equal({"Started", "Stopped"}, Events)
     End Sub
 
@@ -42,9 +48,8 @@ Public Class DebugPersonalityTests
         Assert.True(Debug.Debugging)
 
         ' The desk is closed from outside, as its user would.
-        Dim Desk As Process = GetType(DebugPersonalityCls).GetField("_Desk", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Debug)
-        Desk.Kill()
-        Desk.WaitForExit()
+        Desk(Debug).Kill()
+        Desk(Debug).WaitForExit()
         Debug.Refresh()
 
         Assert.False(Debug.Debugging)
