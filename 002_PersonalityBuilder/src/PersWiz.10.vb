@@ -130,6 +130,10 @@ Partial Public Class PersWiz
         RefreshCreated()
     End Sub
 
+    Private Sub EDelete_Click(sender As Object, e As EventArgs) Handles EDelete.Click
+        AttrRemove_Click(sender, e)
+    End Sub
+
     Public Sub RefreshCreated()
         ' With no fixture loaded, the list is emptied instead of being rebuilt.
         If Fixture Is Nothing Then

@@ -929,8 +929,8 @@ Partial Public Class PersWiz
 
     End Sub
 
-    Private Sub MenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim d4 As New D4Analyser
+    Private Sub MenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuD4Tools.Click
+        Dim d4 As New R20Analyser
         d4.ShowDialog()
     End Sub
 

@@ -99,14 +99,14 @@ Partial Public Class PersWiz
 		End If
 
 		Select Case PersonalityHelper.DMXInputType
-			Case PersonalityHelper.DMXInputTypes.DMX8bitDecimal
+			Case PersonalityHelper.DMXInputTypes.Decimal
 				DVDecimal.Checked = True
-			Case PersonalityHelper.DMXInputTypes.DMX8bitHex
+			Case PersonalityHelper.DMXInputTypes.Decimal8
 				DV8Decimal.Checked = True
-			Case PersonalityHelper.DMXInputTypes.DMX16bitDecimal
+			Case PersonalityHelper.DMXInputTypes.Percent
 				DVPercentage.Checked = True
-			Case PersonalityHelper.DMXInputTypes.DMX16bitHex
-				DVPercentage.Checked = True
+			Case PersonalityHelper.DMXInputTypes.Hex
+				DVHex.Checked = True
 		End Select
 
 		Dim startupMenuItems() As MenuItem = New MenuItem() {MnuStartEmpty, MnuStartNew, MnuStartLoadLast, MnuStartWizard}

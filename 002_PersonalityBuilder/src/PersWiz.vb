@@ -87,6 +87,10 @@ Partial Public Class PersWiz
     Private _RecentFilesMenuItems As ArrayList
 #End Region
     Private _WMSelectedAttribute As Weltezo.Personality.WheelElement
+    ''' <summary>
+    ''' What the registry check allows: 0 restricted, 1 debug, 2 development.
+    ''' </summary>
+    Private FeatureLevel As Integer
     'Event handlers
     Friend WithEvents AttrEventHandler As Weltezo.Personality.Attribute
     Friend WithEvents MnuD4Tools As MenuItem

@@ -15,9 +15,9 @@ Public Class Wizard
             _Fixture.Modes.Add(DefaultDmxGrp)
             Dim Is16bit As Boolean = False
             For Each Attr As Attribute In _Fixture.Attributes
-                Dim ModeAttr As New ModeAttribute(_Fixture, Attr)
+                Dim ModeAttr As New ModeAttribute(DefaultDmxGrp, Attr)
                 DefaultDmxGrp.Attributes.Add(ModeAttr)
-                If Attr.MaxResolution = ResolutionValues.SixteenBit Then
+                If Attr.MaxResolution = ResolutionValues.Bits16 Then
                     Is16bit = True
                 End If
             Next
@@ -132,7 +132,7 @@ Public Class Wizard
             Dim fmt As New StringFormat(StringFormat.GenericDefault)
 
             fmt.Alignment = StringAlignment.Center
-            e.Graphics.DrawString(IIf(DirectCast(e.Item, TemplateListItem).Data.MaxResolution = ResolutionValues.SixteenBit, "þ", "¨"), e.SubItem.Font, New SolidBrush(e.SubItem.ForeColor), e.Bounds, fmt)
+            e.Graphics.DrawString(IIf(DirectCast(e.Item, TemplateListItem).Data.MaxResolution = ResolutionValues.Bits16, "þ", "¨"), e.SubItem.Font, New SolidBrush(e.SubItem.ForeColor), e.Bounds, fmt)
         Else
             e.DrawDefault = True
         End If
@@ -148,7 +148,7 @@ Public Class Wizard
             ' The first subitem's bounds span the whole row, so this skips clicks on the name
             ' column and toggles only on the 16-bit cell.
             If SubItem IsNot Nothing AndAlso Not SubItem.Bounds = Itemmm.Bounds Then
-                Itemmm.Data.MaxResolution = IIf(Itemmm.Data.MaxResolution = ResolutionValues.EightBit, ResolutionValues.SixteenBit, ResolutionValues.EightBit)
+                Itemmm.Data.MaxResolution = IIf(Itemmm.Data.MaxResolution = ResolutionValues.Bits8, ResolutionValues.Bits16, ResolutionValues.Bits8)
                 ' DrawSubItem draws the cell from MaxResolution, not from this text.
                 SubItem.Text = String.Empty
             End If
