@@ -752,13 +752,13 @@ Partial Public Class PersWiz
     Private Sub DbgStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DbgStop.Click
         PersonalityDebug.DStop()
     End Sub
-    Private Sub PersonalityDebug_Started()
+    Private Sub PersonalityDebug_Started() Handles PersonalityDebug.Started
         ' Stop and Reload are available only while debugging, and Start only while stopped.
         DbgStop.Enabled = True
         DbgReload.Enabled = True
         DbgStart.Enabled = False
     End Sub
-    Private Sub PersonalityDebug_Stopped()
+    Private Sub PersonalityDebug_Stopped() Handles PersonalityDebug.Stopped
         DbgStop.Enabled = False
         DbgReload.Enabled = False
         DbgStart.Enabled = True
