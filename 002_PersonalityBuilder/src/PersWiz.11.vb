@@ -76,6 +76,7 @@ Partial Public Class PersWiz
 
         UpdateChannelGrid()
         RefreshLocate()
+        If ViewTabPages.SelectedTab Is CellsTab Then LoadCellTab()
     End Sub
 
     Public Sub RefreshLocate()

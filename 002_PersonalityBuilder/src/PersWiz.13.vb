@@ -552,7 +552,41 @@ Partial Public Class PersWiz
     ' Mode Cells Grid
 
 
-    Private Sub CellsGrd_DragOver(ByVal sender As Object, ByVal e As DragEventArgs)
+    Private CellTabMode As Mode
+
+    ''' <summary>
+    ''' Lists the current mode's cells and offers the fixture's other modes to add as cells.
+    ''' The mode's cell list is watched from here on, ahead of the list the grid shows.
+    ''' </summary>
+    Private Sub LoadCellTab()
+
+        If CellTabMode IsNot Nothing Then RemoveHandler CellTabMode.Cells.ListChanged, AddressOf CellTabCells_ListChanged
+        CellTabMode = CurrentMode
+        If CellTabMode IsNot Nothing Then AddHandler CellTabMode.Cells.ListChanged, AddressOf CellTabCells_ListChanged
+        InfoDisplay.LoadCellList(CellsGrd, CurrentMode)
+        CellTabModeCombo.Items.Clear()
+
+        If Fixture IsNot Nothing Then
+            For Each Mode As Mode In Fixture.Modes
+                If Mode IsNot CurrentMode Then CellTabModeCombo.Items.Add(Mode)
+            Next
+        End If
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Mono's DataGrid fails on the first row added to an empty list it shows, so the grid is
+    ''' given a new list, which already holds the first cell, before the old one reports it.
+    ''' </summary>
+    Private Sub CellTabCells_ListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+
+        If e.ListChangedType = ListChangedType.ItemAdded AndAlso CellTabMode.Cells.Count = 1 Then InfoDisplay.LoadCellList(CellsGrd, CellTabMode)
+
+    End Sub
+
+
+    Private Sub CellsGrd_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles CellsGrd.DragOver
 
         ' The drop effect stays at its default unless a Mode is dragged over a mode cell list and
         ' the dragged mode's name differs from the edited mode's name. This keeps a mode from
@@ -562,7 +596,7 @@ Partial Public Class PersWiz
             If TypeOf CellsGrd.DataSource Is BindingList(Of ModeCell) Then
 
                 Dim NewMode As Mode = CType(e.Data.GetData(GetType(Mode)), Mode)
-                If CType(CType(CellsGrd.DataSource, BindingList(Of ModeCell))(0).Parent, Mode).Name <> NewMode.Name Then
+                If CurrentMode.Name <> NewMode.Name Then
                     e.Effect = DragDropEffects.Link
                 End If
 
@@ -577,7 +611,7 @@ Partial Public Class PersWiz
     ''' Adds one cell naming the dropped mode. GetData gives Nothing when no Mode is present, which
     ''' the check below handles.
     ''' </summary>
-    Private Sub CellsGrd_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub CellsGrd_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles CellsGrd.DragDrop
 
         If CurrentMode IsNot Nothing Then
 
@@ -596,7 +630,7 @@ Partial Public Class PersWiz
     ''' <summary>
     ''' Adds as many cells as the count box shows, and a count of 0 adds none.
     ''' </summary>
-    Private Sub CellTabAddBtn_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CellTabAddBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CellTabAddBtn.Click
 
         If CurrentMode IsNot Nothing Then
 
@@ -618,7 +652,7 @@ Partial Public Class PersWiz
     ''' cells are collected first and removed afterwards, because removing while walking the indexes
     ''' would shift the rows and misalign IsSelected with the cells.
     ''' </summary>
-    Private Sub CellTabDeleteBtn_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CellTabDeleteBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CellTabDeleteBtn.Click
 
         If String.IsNullOrEmpty(CellsGrd.DataMember) Then
 
@@ -659,6 +693,21 @@ Partial Public Class PersWiz
             If ModeCell IsNot Nothing Then
                 Dim NewLink As New AttributeLink(ModeCell)
                 ModeCell.AttributeLinks.Add(NewLink)
+            End If
+
+        End If
+
+    End Sub
+
+    Private Sub DeleteCellMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteCellMenuItem.Click
+
+        If _ContextNode IsNot Nothing Then
+
+            Dim ModeCell As ModeCell = TryCast(_ContextNode.Data, ModeCell)
+
+            If ModeCell IsNot Nothing Then
+                ModeCell.Remove()
+                UpdateChannelGrid()
             End If
 
         End If

@@ -368,6 +368,7 @@ Partial Public Class PersWiz
 				CurrentMode = CType(SelectedNode.Data, Mode)
 				LoadModeProperties(CurrentMode)
 				ViewTabPages.SelectedTab = CellsTab
+				LoadCellTab()
 
 			Case "Cell"
 				CurrentMode = SelectedNode.Data.Parent
