@@ -75,7 +75,7 @@ Partial Public Class PersWiz
         ' carries on so the list is still cleared afterwards.
         For Each dataItem In (From I In _FixtureTreeSelected Where I IsNot Nothing)
             Try
-                GetTag(dataItem).BackColor = Color.White
+                Weltezo.Personality.Builder.Extensions.TagExtension.GetTag(dataItem).BackColor = Color.White
             Catch ex As Exception
                 ExceptionHandling.ExceptionManager.LogException(ex, Diagnostics.TraceEventType.Error)
                 MsgBox("NULL Tag Error", MsgBoxStyle.OkOnly, "Personality Builder")

@@ -72,6 +72,23 @@ Public Class CellsTests
     End Sub
 
     <Fact>
+    Public Sub SelectingAModesCellsNodeShowsItsCellsOnTheOpenTab()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Main As Mode = Nothing
+            Dim Pixel = AddCells(Wiz, ShowCellsOfMain(Wiz, Main), 1)
+            Wiz.FixtureTree.SelectedNode = ModeNode(Wiz, Pixel)
+            Wiz.VCells.PerformClick()
+            Assert.Equal("Cells for Mode: Pixel", Wiz.CellsGrd.CaptionText)
+            Wiz.FixtureTree.SelectedNode = ModeNode(Wiz, Main).Nodes(1)
+            Assert.Same(Wiz.CellsTab, Wiz.ViewTabPages.SelectedTab)
+            Assert.Equal({"Cell 1"}, ListedCells(Wiz))
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DeleteCellRemovesTheSelectedRow()
         Dim Wiz = OpenPersWiz()
         Try
