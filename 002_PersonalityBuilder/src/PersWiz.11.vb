@@ -964,7 +964,7 @@ Partial Public Class PersWiz
         FilterOnOff.Checked = sender.Checked
     End Sub
 
-    Private Sub btn_LinePad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_LinePad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_LinePad.Click
 
         Dim myFuncntions As BindingList(Of [Function])
         Dim i As Integer

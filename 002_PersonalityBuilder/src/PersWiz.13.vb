@@ -82,7 +82,7 @@ Partial Public Class PersWiz
     ''' selection every row does. Example: starts 0, 10, 20 with a maximum of 255 give ends 9, 19,
     ''' 255.
     ''' </summary>
-    Private Sub btn_EndFromStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_EndFromStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_EndFromStart.Click
 
         Dim funcs As BindingList(Of Weltezo.Personality.Function)
         Dim idx As Integer
@@ -137,7 +137,7 @@ Partial Public Class PersWiz
     ''' the first row always starts at 0. The selection rule is the same. Example: ends 9, 19, 255
     ''' give starts 0, 10, 20.
     ''' </summary>
-    Private Sub btn_StartFromEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_StartFromEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_StartFromEnd.Click
 
         Dim idx As Integer
         Dim funcs As BindingList(Of Weltezo.Personality.Function)

@@ -432,8 +432,8 @@ Partial Public Class PersWiz
             Try
                 ' The implicit string-to-Integer conversion throws for non-numeric text, which
                 ' sets Err.Number to 13. Other failures are only logged.
-                Dim TextAsInteger As Integer = AssignStart.Text
-                If AssignStart.Text < 0 Then
+                Dim TextAsInteger As Integer = ResolutionConverter.ParseString(CType(ValuesGrd.DataSource, IList)?(0), AssignStart.Text)
+                If TextAsInteger < 0 Then
                     MsgBox("DMX Start Value must not be negative", MsgBoxStyle.OkOnly, "Assign DMX Value")
                     AssignStart.Text = 0
                 End If
@@ -454,8 +454,8 @@ Partial Public Class PersWiz
             Try
                 ' The implicit string-to-Integer conversion throws for non-numeric text, which
                 ' sets Err.Number to 13. Other failures are only logged.
-                Dim TextAsInteger As Integer = AssignEnd.Text
-                If AssignEnd.Text < 0 Then
+                Dim TextAsInteger As Integer = ResolutionConverter.ParseString(CType(ValuesGrd.DataSource, IList)?(0), AssignEnd.Text)
+                If TextAsInteger < 0 Then
                     MsgBox("DMX End Value must not be negative", MsgBoxStyle.OkOnly, "Assign DMX Value")
                     AssignEnd.Text = 0
                 End If
@@ -556,7 +556,7 @@ Partial Public Class PersWiz
             Else
                 F.DMXStart = CS
                 CS += DiffValue
-                F.DMXEnd = CS - 1
+                F.DMXEnd = CS - Math.Sign(DiffValue)
             End If
         Next
     End Sub

@@ -128,14 +128,12 @@ namespace Weltezo.Personality
         /// <summary>
         /// DMXStart as text in the current DMX display format.
         /// </summary>
-        [Browsable(false)]
         public string DMXStartConverted
         {
             get { return ResolutionConverter.MakeString(this, DMXStart); }
             set { DMXStart = ResolutionConverter.ParseString(this, value); }
         }
 
-        [Browsable(false)]
         public string DMXEndConverted
         {
             get { return ResolutionConverter.MakeString(this, DMXEnd); }
