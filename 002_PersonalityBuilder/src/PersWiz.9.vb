@@ -430,8 +430,8 @@ Partial Public Class PersWiz
     Private Sub AssignStart_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssignStart.TextChanged
         If AssignStart.Text <> String.Empty Then
             Try
-                ' The implicit string-to-Integer conversion throws for non-numeric text, which
-                ' sets Err.Number to 13. Other failures are only logged.
+                ' ResolutionConverter throws for text that is not a DMX value in the current display
+                ' format, which sets Err.Number to 13. Other failures are only logged.
                 Dim TextAsInteger As Integer = ResolutionConverter.ParseString(CType(ValuesGrd.DataSource, IList)?(0), AssignStart.Text)
                 If TextAsInteger < 0 Then
                     MsgBox("DMX Start Value must not be negative", MsgBoxStyle.OkOnly, "Assign DMX Value")
@@ -452,8 +452,8 @@ Partial Public Class PersWiz
     Private Sub AssignEnd_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssignEnd.TextChanged
         If AssignEnd.Text <> String.Empty Then
             Try
-                ' The implicit string-to-Integer conversion throws for non-numeric text, which
-                ' sets Err.Number to 13. Other failures are only logged.
+                ' ResolutionConverter throws for text that is not a DMX value in the current display
+                ' format, which sets Err.Number to 13. Other failures are only logged.
                 Dim TextAsInteger As Integer = ResolutionConverter.ParseString(CType(ValuesGrd.DataSource, IList)?(0), AssignEnd.Text)
                 If TextAsInteger < 0 Then
                     MsgBox("DMX End Value must not be negative", MsgBoxStyle.OkOnly, "Assign DMX Value")

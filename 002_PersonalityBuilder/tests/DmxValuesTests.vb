@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Windows.Forms
 Imports Personality_Builder
 Imports Weltezo.Personality
