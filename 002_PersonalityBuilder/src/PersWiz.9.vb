@@ -430,10 +430,10 @@ Partial Public Class PersWiz
     Private Sub AssignStart_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssignStart.TextChanged
         If AssignStart.Text <> String.Empty Then
             Try
-                ' The implicit string-to-Integer conversion throws for non-numeric text, which
-                ' sets Err.Number to 13. Other failures are only logged.
-                Dim TextAsInteger As Integer = AssignStart.Text
-                If AssignStart.Text < 0 Then
+                ' ResolutionConverter throws for text that is not a DMX value in the current display
+                ' format, which sets Err.Number to 13. Other failures are only logged.
+                Dim TextAsInteger As Integer = ResolutionConverter.ParseString(CType(ValuesGrd.DataSource, IList)?(0), AssignStart.Text)
+                If TextAsInteger < 0 Then
                     MsgBox("DMX Start Value must not be negative", MsgBoxStyle.OkOnly, "Assign DMX Value")
                     AssignStart.Text = 0
                 End If
@@ -452,10 +452,10 @@ Partial Public Class PersWiz
     Private Sub AssignEnd_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssignEnd.TextChanged
         If AssignEnd.Text <> String.Empty Then
             Try
-                ' The implicit string-to-Integer conversion throws for non-numeric text, which
-                ' sets Err.Number to 13. Other failures are only logged.
-                Dim TextAsInteger As Integer = AssignEnd.Text
-                If AssignEnd.Text < 0 Then
+                ' ResolutionConverter throws for text that is not a DMX value in the current display
+                ' format, which sets Err.Number to 13. Other failures are only logged.
+                Dim TextAsInteger As Integer = ResolutionConverter.ParseString(CType(ValuesGrd.DataSource, IList)?(0), AssignEnd.Text)
+                If TextAsInteger < 0 Then
                     MsgBox("DMX End Value must not be negative", MsgBoxStyle.OkOnly, "Assign DMX Value")
                     AssignEnd.Text = 0
                 End If
@@ -556,7 +556,7 @@ Partial Public Class PersWiz
             Else
                 F.DMXStart = CS
                 CS += DiffValue
-                F.DMXEnd = CS - 1
+                F.DMXEnd = CS - Math.Sign(DiffValue)
             End If
         Next
     End Sub
