@@ -59,13 +59,18 @@ Public Class HistoryCompiler
             Me.Refresh()
             CurrentFixture = New Fixture
             CurrentFixture.Name = "Temp"
-            CurrentFixture.Load(D4File.FullName)
+            Try
+                CurrentFixture.Load(D4File.FullName)
+            Catch ex As Exception
+                Convert_LoadError("Load", ex.Message)
+            End Try
             For Each HistoryEntry As History In CurrentFixture.History
                 ' Keeps entries dated after StartDate minus one day and up to EndDate, with
                 ' both pickers' time of day included. For example, a start of 10 Mar 14:00
                 ' gives a lower bound of 9 Mar 14:00, so an entry dated 10 Mar (midnight)
-                ' still counts. CDate parses the entry text using the current culture.
-                If CDate(HistoryEntry.Date) > DateAdd(DateInterval.Day, -1, StartDate.Value) And CDate(HistoryEntry.Date) <= EndDate.Value Then
+                ' still counts. The entry text is a dd-MM-yy date.
+                Dim EntryDate As Date = Date.ParseExact(HistoryEntry.Date, "dd-MM-yy", Globalization.CultureInfo.InvariantCulture)
+                If EntryDate > DateAdd(DateInterval.Day, -1, StartDate.Value) And EntryDate <= EndDate.Value Then
                     HTMLFile.WriteLine("<tr>")
                     HTMLFile.WriteLine("<td>" + CurrentFixture.Company + "</td>")
                     HTMLFile.WriteLine("<td>" + CurrentFixture.Name + "</td>")

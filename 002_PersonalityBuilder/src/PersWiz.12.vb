@@ -28,7 +28,7 @@ Partial Public Class PersWiz
 #Region "Methods"
 
 
-    Private Sub MenuGenR20s_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub MenuGenR20s_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuGenR20s.Click
 
 
         Dim R20File As R20Cls = Nothing
@@ -61,6 +61,8 @@ Partial Public Class PersWiz
                     Dim promptMsg = "Please enter a new Pearl reference:"
                     Do
                         ModeRef = InputBox(promptMsg, "Sub Mode Pearl Reference", ModeRef)
+                        ' Cancel (an empty answer) abandons the rest of this mode's sub-modes.
+                        If ModeRef = "" Then GoTo NextMode
                         ' A sub-mode reference must be 1 to 11 characters with no spaces. The
                         ' prompt repeats until it gets one.
                         If (ModeRef.Length > 0 And ModeRef.Length < 12 And Not ModeRef.Contains(" ")) Then Exit Do

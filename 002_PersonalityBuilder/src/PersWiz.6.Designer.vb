@@ -806,7 +806,7 @@ Partial Public Class PersWiz
         'OpenFileDlg
         '
         Me.OpenFileDlg.DefaultExt = "d4"
-        Me.OpenFileDlg.Filter = "D4 Personality|*.d4|R20 Personality|*.r20"
+        Me.OpenFileDlg.Filter = "D4 Personality|*.d4|R20 Personality|*.r20;*.R20"
         '
         'ViewTabPages
         '

@@ -49,13 +49,13 @@ Public Class R20Analyser
             FileList.Add(New StreamWriter(New FileStream(SaveDir.FullName & "\Wheel_" & n & ".txt", FileMode.Create)))
         Next
 
-        FileCount = Search.GetFiles("*.R20").Length
+        FileCount = R20Files(Search).Length
         ProgressBar.Maximum = FileCount
         ProgressBar.Minimum = 0
         ProgressBar.Value = 0
         StatusLbl.Text = "Processing..."
 
-        For Each TheFile In Search.GetFiles("*.R20")
+        For Each TheFile In R20Files(Search)
             StatusLbl.Text = TheFile.Name
             ' The loop runs on the UI thread, so the label and progress bar only repaint when
             ' forced.
@@ -85,6 +85,13 @@ Public Class R20Analyser
     End Sub
 #End Region
 
+    ''' <summary>
+    ''' The .r20 files of a folder, whatever the case of their extension.
+    ''' </summary>
+    Private Function R20Files(ByVal Folder As DirectoryInfo) As FileInfo()
+        Return Folder.GetFiles().Where(Function(F) LCase(F.Extension) = ".r20").ToArray
+    End Function
+
     Private Sub CloseBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseBut.Click
         Me.DialogResult = DialogResult.OK
     End Sub
@@ -102,21 +109,21 @@ Public Class R20Analyser
         ' open until the loop ends.
         LogFile = New StreamWriter(New FileStream(SaveDir.FullName & "\ErrorLog.txt", FileMode.Create))
 
-        FileCount = Search.GetFiles("*.R20").Length
+        FileCount = R20Files(Search).Length
         ProgressBar.Maximum = FileCount
         ProgressBar.Minimum = 0
         ProgressBar.Value = 0
         StatusLbl.Text = "Processing..."
 
-        For Each TheFile In Search.GetFiles("*.R20")
+        For Each TheFile In R20Files(Search)
             StatusLbl.Text = TheFile.Name
             Me.Refresh()
             ' LoadError is raised while Convert.Load runs, so the name must be set first for the
             ' log line to name this file.
             FileName = TheFile.Name
             Fix = Convert.Load(TheFile)
-            ' Only the text before the first dot is kept, so "a.b.R20" is saved as "a.d4".
-            Fix.FileName = SaveDir.FullName & "\" & TheFile.Name.Split(CChar("."))(0) & ".d4"
+            ' Only the extension is replaced, so "a.b.R20" is saved as "a.b.d4".
+            Fix.FileName = SaveDir.FullName & "\" & Path.GetFileNameWithoutExtension(TheFile.Name) & ".d4"
             Fix.Save(True, False, True)
             FileCount -= 1
             ProgressBar.Value = ProgressBar.Maximum - FileCount
@@ -183,7 +190,7 @@ Public Class R20Analyser
 
         ' The progress bar is reset for each folder, so it shows progress within the current
         ' folder only.
-        FilesLeft = SearchFolder.GetFiles("*.R20").Length
+        FilesLeft = R20Files(SearchFolder).Length
         ProgressBar.Maximum = FilesLeft
         ProgressBar.Minimum = 0
         ProgressBar.Value = 0
@@ -210,7 +217,7 @@ Public Class R20Analyser
         AnalyseInfo(0).WriteLine("|--------------+-------+--------+--------+--------+--------+---------+--------+--------+--------+--------+--------+--------+--------+--------|")
 
 
-        For Each TheFile As FileInfo In SearchFolder.GetFiles("*.R20")
+        For Each TheFile As FileInfo In R20Files(SearchFolder)
 
 
             StatusLbl.Text = TheFile.Name
