@@ -263,10 +263,8 @@ Partial Public Class PersWiz
         Dim st As Integer
         Dim ed As Integer
         Try
-            ' The range comes from the parent's function at position Locate - 1. If that lookup
-            ' throws, a warning is logged and 0 to 100 is used.
-            st = _ContextNode.Data.Parent.Functions.Item(_ContextNode.Data.Parent.Locate - 1).RangeStart
-            ed = _ContextNode.Data.Parent.Functions.Item(_ContextNode.Data.Parent.Locate - 1).RangeEnd
+            st = Func.RangeStart
+            ed = Func.RangeEnd
         Catch ex As Exception
             ExceptionHandling.ExceptionManager.LogException(ex, Diagnostics.TraceEventType.Warning)
             st = 0
@@ -312,7 +310,7 @@ Partial Public Class PersWiz
                 Case Is = st : FRCLocate_0.Checked = True
                 ' With st 0 and ed 100 this case matches 50. Values that match none of the three
                 ' cases tick Other.
-                Case Is = st + ((ed - st) / 2) : FRCLocate_50.Checked = True
+                Case Is = st + ((ed - st) \ 2) : FRCLocate_50.Checked = True
                 Case Is = ed : FRCLocate_100.Checked = True
                 Case Else : FRCLocate_Other.Checked = True
             End Select
@@ -322,7 +320,7 @@ Partial Public Class PersWiz
             FCPowerOn.Checked = True
             Select Case CType(Func.Parent, Attribute).PowerOnAt
                 Case Is = st : FRCPowerOn_0.Checked = True
-                Case Is = st + ((ed - st) / 2) : FRCPowerOn_50.Checked = True
+                Case Is = st + ((ed - st) \ 2) : FRCPowerOn_50.Checked = True
                 Case Is = ed : FRCPowerOn_100.Checked = True
                 Case Else : FRCPowerOn_Other.Checked = True
             End Select
@@ -332,7 +330,7 @@ Partial Public Class PersWiz
             FCHighlight.Checked = True
             Select Case CType(Func.Parent, Attribute).HighlightAt
                 Case Is = st : FRCHighlight_0.Checked = True
-                Case Is = st + ((ed - st) / 2) : FRCHighlight_50.Checked = True
+                Case Is = st + ((ed - st) \ 2) : FRCHighlight_50.Checked = True
                 Case Is = ed : FRCHighlight_100.Checked = True
                 Case Else : FRCHighlight_Other.Checked = True
             End Select
@@ -342,7 +340,7 @@ Partial Public Class PersWiz
             FCLowlight.Checked = True
             Select Case CType(Func.Parent, Attribute).LowlightAt
                 Case Is = st : FRCLowlight_0.Checked = True
-                Case Is = st + ((ed - st) / 2) : FRCLowlight_50.Checked = True
+                Case Is = st + ((ed - st) \ 2) : FRCLowlight_50.Checked = True
                 Case Is = ed : FRCLowlight_100.Checked = True
                 Case Else : FRCLowlight_Other.Checked = True
             End Select
@@ -352,7 +350,7 @@ Partial Public Class PersWiz
             FCClear.Checked = True
             Select Case CType(Func.Parent, Attribute).ClearAt
                 Case Is = st : FRCClear_0.Checked = True
-                Case Is = st + ((ed - st) / 2) : FRCClear_50.Checked = True
+                Case Is = st + ((ed - st) \ 2) : FRCClear_50.Checked = True
                 Case Is = ed : FRCClear_100.Checked = True
                 Case Else : FRCClear_Other.Checked = True
             End Select
@@ -366,6 +364,41 @@ Partial Public Class PersWiz
             FunctionRangeContext.Show(sender, Position)
         End If
 
+    End Sub
+
+    'Give the right-clicked function a role of its attribute; a ticked item takes the role away
+    Private Sub FCRole_Click(sender As Object, e As EventArgs) Handles FCLocate.Click, FCPowerOn.Click, FCHighlight.Click, FCLowlight.Click, FCClear.Click, _
+                                                                       FRCLocate.Click, FRCPower.Click, FRCHighlight.Click, FRCLowlight.Click, FRCClear.Click
+        Dim Role As New InfoDisplay.LocateDisplay(_ContextNode.Data.Parent, [Enum].Parse(GetType(InfoDisplay.LocateShow), sender.Text.Replace(" ", "")))
+        If sender.Checked Then
+            Role.LocateFunction = "None"
+        Else
+            Role.LocateFunctionID = _ContextNode.Data.Id
+        End If
+        RefreshLocate()
+    End Sub
+
+    'Give the right-clicked function a role at a level of its range, the levels ShowFunctionContext ticks
+    Private Sub FRCLevel_Click(sender As Object, e As EventArgs) Handles FRCLocate_0.Click, FRCLocate_50.Click, FRCLocate_100.Click, FRCLocate_Other.Click, _
+                                                                         FRCPowerOn_0.Click, FRCPowerOn_50.Click, FRCPowerOn_100.Click, FRCPowerOn_Other.Click, _
+                                                                         FRCHighlight_0.Click, FRCHighlight_50.Click, FRCHighlight_100.Click, FRCHighlight_Other.Click, FRCHighlight_Remove.Click, _
+                                                                         FRCLowlight_0.Click, FRCLowlight_50.Click, FRCLowlight_100.Click, FRCLowlight_Other.Click, FRCLowlight_Remove.Click, _
+                                                                         FRCClear_0.Click, FRCClear_50.Click, FRCClear_100.Click, FRCClear_Other.Click, FRCClear_Remove.Click
+        Dim Func As Weltezo.Personality.Function = _ContextNode.Data
+        Dim Role As New InfoDisplay.LocateDisplay(Func.Parent, [Enum].Parse(GetType(InfoDisplay.LocateShow), sender.Parent.Text.Replace(" ", "")))
+        Dim st As Integer = Func.RangeStart
+        Dim ed As Integer = Func.RangeEnd
+        Select Case sender.Text
+            Case "Remove"
+                Role.LocateFunction = "None"
+            Case "Other"
+                Role.LocateValue = New DMXValueDlg(sender.Parent.Text, st, ed, Cursor.Position).SetValue(Role.LocateValue)
+                Role.LocateFunctionID = Func.Id
+            Case Else
+                Role.LocateValue = If(sender.Text = "0%", st, If(sender.Text = "50%", st + ((ed - st) \ 2), ed))
+                Role.LocateFunctionID = Func.Id
+        End Select
+        RefreshLocate()
     End Sub
 
     'Tidy up on close

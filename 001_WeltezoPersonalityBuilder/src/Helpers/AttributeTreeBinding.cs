@@ -320,14 +320,14 @@ namespace Weltezo.Personality.Builder.Helpers
             // Left stays yellow, so each role keeps a side.
             if (Locate && Lowlight == false && PowerOn == false) Right = System.Drawing.Color.LightGreen;
 
-            // Draw bottom
+            // Draw left
             try
             {
                 x = 0;
                 for (y = 0; y <= Icon.Width - 1; y++)
                 {
-                    Icon.SetPixel(x, y, Bottom);
-                    Icon.SetPixel(x + 1, y, Bottom);
+                    Icon.SetPixel(x, y, Left);
+                    Icon.SetPixel(x + 1, y, Left);
                 }
                 // Do the extra pixel to give it the 3D Border
                 x = Icon.Height - 1;
@@ -347,8 +347,8 @@ namespace Weltezo.Personality.Builder.Helpers
                 y = Icon.Width - 1;
                 for (x = 0; x <= Icon.Height - 1; x++)
                 {
-                    Icon.SetPixel(x, y, Left);
-                    Icon.SetPixel(x, y - 1, Left);
+                    Icon.SetPixel(x, y, Bottom);
+                    Icon.SetPixel(x, y - 1, Bottom);
                 }
             }
             catch (Exception ex) { ExceptionManager.LogException(ex, System.Diagnostics.TraceEventType.Error); }
