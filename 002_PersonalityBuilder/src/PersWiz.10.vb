@@ -389,15 +389,13 @@ Partial Public Class PersWiz
         Dim st As Integer = Func.RangeStart
         Dim ed As Integer = Func.RangeEnd
         Select Case sender.Text
-            Case "Remove"
-                Role.LocateFunction = "None"
-            Case "Other"
-                Role.LocateValue = New DMXValueDlg(sender.Parent.Text, st, ed, Cursor.Position).SetValue(Role.LocateValue)
-                Role.LocateFunctionID = Func.Id
-            Case Else
-                Role.LocateValue = If(sender.Text = "0%", st, If(sender.Text = "50%", st + ((ed - st) \ 2), ed))
-                Role.LocateFunctionID = Func.Id
+            Case "0%" : Role.LocateValue = st
+            Case "50%" : Role.LocateValue = st + ((ed - st) \ 2)
+            Case "100%" : Role.LocateValue = ed
+            Case "Other" : Role.LocateValue = New DMXValueDlg(sender.Parent.Text, st, ed, Cursor.Position).SetValue(Role.LocateValue)
+            Case "Remove" : Role.LocateFunction = "None"
         End Select
+        If sender.Text <> "Remove" Then Role.LocateFunctionID = Func.Id
         RefreshLocate()
     End Sub
 
