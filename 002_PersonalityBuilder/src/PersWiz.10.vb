@@ -385,7 +385,7 @@ Partial Public Class PersWiz
         e.Cancel = Not CheckSave()
         SaveConfig()
     End Sub
-    Private Sub Fixture_FixtureName_Changed(sender As Object, NewName As EventArgs)
+    Private Sub Fixture_FixtureName_Changed(sender As Object, NewName As EventArgs) Handles Fixture.FixtureNameChanged
 
         SetWindowTitle()
 
@@ -400,6 +400,7 @@ Partial Public Class PersWiz
             ' saved never shows it. Example title: "Company Name * (Read Only) - Personality
             ' Builder".
             If System.IO.File.Exists(Fixture.FileName) AndAlso (System.IO.File.GetAttributes(Fixture.FileName) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly Then Title &= " (Read Only)"
+            ClrReadOnlyFlag.Enabled = Title.EndsWith(" (Read Only)")
             Title &= " - Personality Builder"
             Me.Text = Title
         Else
@@ -429,7 +430,7 @@ Partial Public Class PersWiz
         LoadPearlWheelMapping()
     End Sub
 
-    Private Sub Fixture_Changed()
+    Private Sub Fixture_Changed() Handles Fixture.Changed
         ' Changes made while the fixture is loading are ignored, so loading does not fill the undo
         ' stack.
         If Fixture IsNot Nothing AndAlso Not Fixture.IsLoading Then
@@ -438,7 +439,7 @@ Partial Public Class PersWiz
         End If
 
     End Sub
-    Private Sub Fixture_Clean(sender As Object, e As PropertyChangedEventArgs)
+    Private Sub Fixture_Clean(sender As Object, e As PropertyChangedEventArgs) Handles Fixture.Clean
         ' Only a notification with no event arguments refreshes the title.
         If e Is Nothing Then
             SetWindowTitle()

@@ -772,7 +772,7 @@ Partial Public Class PersWiz
     End Sub
 #End Region
 
-    Private Sub RecentFiles_Refresh()
+    Private Sub RecentFiles_Refresh() Handles RecentFiles.Refresh
 
         ' Only the items added by the previous refresh are removed, so the other File menu items
         ' stay in place.
@@ -785,10 +785,10 @@ Partial Public Class PersWiz
 
         For Each recentFile As FileInfo In RecentFiles
             Dim menu As MenuItem
-            menu = FileMnu.MenuItems.Add(recentFile.Name, New EventHandler(AddressOf RecentFile_Click))
+            menu = New MenuItem(recentFile.Name, New EventHandler(AddressOf RecentFile_Click))
             ' Each item is placed straight after the separator, so each later file pushes the
             ' earlier ones down and the menu lists them in reverse order of RecentFiles.
-            menu.Index = MenuRecentSep.Index + 1
+            FileMnu.MenuItems.Add(MenuRecentSep.Index + 1, menu)
             ' Items are kept in the same order as RecentFiles, which RecentFile_Click relies on to
             ' find the file.
             _RecentFilesMenuItems.Add(menu)

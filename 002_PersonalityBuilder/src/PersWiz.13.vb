@@ -203,7 +203,7 @@ Partial Public Class PersWiz
 
     End Sub
 
-    Private Sub ClrReadOnlyFlag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClrReadOnlyFlag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClrReadOnlyFlag.Click
 
         ClearReadOnlyFlag()
 
@@ -342,7 +342,7 @@ Partial Public Class PersWiz
     ''' Saves the fixture into the console's fixture library folder. The current file name is kept.
     ''' A fixture that was never saved is named "Company_Name.d4", for example "Unknown_Spot250.d4".
     ''' </summary>
-    Private Sub MenuSaveLibrary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuSaveLibrary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSaveLibrary.Click
 
         If Fixture Is Nothing Then
             MessageBox.Show("You must first create a new fixture from the file menu before saving.", "Personality Builder", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -415,8 +415,8 @@ Partial Public Class PersWiz
 
             Case Windows.Forms.DialogResult.No
 
-                ' No opens Save As with the library path prefilled, so another name can be chosen.
-                SaveFileDlg.FileName = FileToWrite
+                ' No opens Save As in the library folder, so another name can be chosen.
+                SaveFileDlg.InitialDirectory = Library
                 MenuSaveAs_Click(sender, e)
 
         End Select
@@ -441,7 +441,7 @@ Partial Public Class PersWiz
 
         ' then check D4 settings
         If String.IsNullOrEmpty(library) Then
-            library = CType(Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Weltezo\Desk\FactorySetting", "BaseDir", String.Empty), String)
+            library = CType(Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Weltezo\Desk\FactorySettings", "BaseDir", String.Empty), String)
 
             If Not String.IsNullOrEmpty(library) Then
                 ' Only this fallback needs the subfolder appended. The other two settings name the
@@ -498,7 +498,7 @@ Partial Public Class PersWiz
     ''' Shared handler for the four startup menu items, which behave as a radio group. The sender
     ''' must be a MenuItem whose Tag holds a StartupTypes value, since both are read late-bound.
     ''' </summary>
-    Private Sub MnuStartUpItems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuStartUpItems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuStartEmpty.Click, MnuStartNew.Click, MnuStartLoadLast.Click, MnuStartWizard.Click
 
         MnuStartEmpty.Checked = False
         MnuStartNew.Checked = False
@@ -513,7 +513,7 @@ Partial Public Class PersWiz
     ''' <summary>
     ''' The menu check always mirrors the stored setting after toggling.
     ''' </summary>
-    Private Sub MnuSaveWheelMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSaveWheelMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSaveWheelMap.Click
 
         PersonalityHelper.SaveWheelMapping = Not PersonalityHelper.SaveWheelMapping
         MnuSaveWheelMap.Checked = PersonalityHelper.SaveWheelMapping

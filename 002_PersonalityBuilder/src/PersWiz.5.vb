@@ -266,6 +266,7 @@ Partial Public Class PersWiz
 
 		Fixture = New Weltezo.Personality.Fixture()
 		Fixture.Name = "Fixture 1"
+		Fixture.IsDirty = False
 		FixtureTree.SelectedNode = Nothing
 
 		UpdateWheelMappings()

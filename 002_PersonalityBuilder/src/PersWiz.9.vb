@@ -175,9 +175,9 @@ Partial Public Class PersWiz
     End Sub
 
     Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
-        SaveFileDlg.DefaultExt = "d4"
-        SaveFileDlg.Filter = "D4 Personality|*.d4|R20 Personality|*.r20"
-        SaveFileDlg.FilterIndex = 1
+        OpenFileDlg.DefaultExt = "d4"
+        OpenFileDlg.Filter = "D4 Personality|*.d4|R20 Personality|*.r20"
+        OpenFileDlg.FilterIndex = 1
 
         ' Opening a file goes ahead only when CheckSave returns True.
         If CheckSave() Then

@@ -139,7 +139,7 @@ namespace Weltezo.Personality
         /// True once anything changed since the fixture was created, loaded or saved.
         /// </summary>
         [Browsable(false)]
-        public bool IsDirty { get; private set; }
+        public bool IsDirty { get; set; }
 
         /// <summary>
         /// True while Load (or the copy constructor) fills the fixture.
