@@ -459,7 +459,7 @@ Finished:
                         NewPaletteGroup.Add(NewPalette)
                         Found = True
                     Next
-                    If Found Then
+                    If NewPaletteGroup.Count > 0 Then
                         Fixture.Palettes.Add(NewPaletteGroup)
                     End If
                 Next

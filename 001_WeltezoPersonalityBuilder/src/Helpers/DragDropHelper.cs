@@ -245,7 +245,7 @@ namespace Weltezo.Personality.Builder.Helpers
 
                     if (swatchResources != null)
                     {
-                        target.ProcessFileDrop(new string[] { swatchResources.File });
+                        return target.ProcessFileDrop(new string[] { swatchResources.File });
                     }
                 }
             }
