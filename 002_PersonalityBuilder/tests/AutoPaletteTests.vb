@@ -32,11 +32,11 @@ Public Class AutoPaletteTests
     End Function
 
     ''' <summary>
-    ''' The attribute and function each setting of the group names in the fixture (Nothing when
-    ''' it names none).
+    ''' The function each setting of the palettes names in the fixture (Nothing when it names
+    ''' none).
     ''' </summary>
-    Private Shared Function Targets(Fix As Fixture, Group As PaletteGroup) As [Function]()
-        Return Group.SelectMany(Function(P) P.Code).Select(Function(S) Fix.Attributes.FirstOrDefault(Function(A) A.Id = S.AttributeId)?.LookupFunction(S.FunctionId)).ToArray()
+    Private Shared Function Targets(Fix As Fixture, Palettes As IEnumerable(Of Palette)) As [Function]()
+        Return Palettes.SelectMany(Function(P) P.Code).Select(Function(S) Fix.Attributes.FirstOrDefault(Function(A) A.Id = S.AttributeId)?.LookupFunction(S.FunctionId)).ToArray()
     End Function
 
     <Fact>
@@ -56,6 +56,28 @@ Public Class AutoPaletteTests
             Assert.All(Targets(Fix, Group), Sub(F) Assert.Same(Wheel, F.Parent))
             Dim PalettesNode = DirectCast(Fix.Palettes.GetTag(), TreeNode)
             Assert.Equal("Colour", PalettesNode.Nodes(0).Text)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AColourPaletteAlsoSetsTheFunctionThatControlsItsColourAndNothingElse()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Fix = DirectCast(GetPrivate(Wiz, "Fixture"), Fixture)
+            Dim Wheel = AddAttribute(Wiz, "Colour1", "Red", "Green")
+            Dim Prism = AddAttribute(Wiz, "Prism", "Prism Off", "Prism On")
+            Dim Cond As New Conditions.Condition(Wheel) With {.If = String.Format("'{0}'=={1}", Prism.Id, Prism.Functions(1).Id)}
+            Wheel.Conditions.Add(Cond)
+            Cond.Add(Wheel.Functions(0))
+
+            Wiz.Picker.SelectedTab = Wiz.PalettesTab
+            Wiz.AutoPaletteBtn.PerformClick()
+
+            Dim Group = Fix.Palettes.Single()
+            Assert.Equal({Wheel.Functions(0), Prism.Functions(1)}, Targets(Fix, {Group(1)}))
+            Assert.Equal({Wheel.Functions(1)}, Targets(Fix, {Group(2)}))
         Finally
             Wiz.Dispose()
         End Try
