@@ -55,7 +55,7 @@ Partial Public Class PersWiz
             ' The anchor is the first item in the selection list and it is read before
             ' FTClearSelected empties that list. Its index may belong to a different parent from
             ' the clicked node.
-            Dim first As Integer = CInt(GetTag(_FixtureTreeSelected(0)).Index)
+            Dim first As Integer = CInt(Weltezo.Personality.Builder.Extensions.TagExtension.GetTag(_FixtureTreeSelected(0)).Index)
             Dim last As Integer = DirectCast(Node, TreeNode).Index
             FTClearSelected()
             ' The step goes downwards when the click is above the anchor. For example, anchor 5
@@ -75,7 +75,7 @@ Partial Public Class PersWiz
         ' carries on so the list is still cleared afterwards.
         For Each dataItem In (From I In _FixtureTreeSelected Where I IsNot Nothing)
             Try
-                GetTag(dataItem).BackColor = Color.White
+                Weltezo.Personality.Builder.Extensions.TagExtension.GetTag(dataItem).BackColor = Color.White
             Catch ex As Exception
                 ExceptionHandling.ExceptionManager.LogException(ex, Diagnostics.TraceEventType.Error)
                 MsgBox("NULL Tag Error", MsgBoxStyle.OkOnly, "Personality Builder")
@@ -110,7 +110,7 @@ Partial Public Class PersWiz
         End If
     End Sub
 
-    Private Sub GRemove_Click(sender As Object, e As EventArgs) Handles GRemove.Click
+    Private Sub GRemove_Click(sender As Object, e As EventArgs) Handles GRemove.Click, CCDelete.Click, FCDelete.Click, FRCDelete.Click
         DeleteSelected()
     End Sub
 
@@ -176,7 +176,7 @@ Partial Public Class PersWiz
         End If
     End Sub
 
-    Private Sub MacroRemovePop_Click(sender As Object, e As EventArgs)
+    Private Sub MacroRemovePop_Click(sender As Object, e As EventArgs) Handles MacroRemovePop.Click
 
         DeleteSelected()
 
@@ -429,7 +429,7 @@ Partial Public Class PersWiz
         LoadPearlWheelMapping()
     End Sub
 
-    Private Sub Fixture_Changed()
+    Private Sub Fixture_Changed() Handles Fixture.Changed
         ' Changes made while the fixture is loading are ignored, so loading does not fill the undo
         ' stack.
         If Fixture IsNot Nothing AndAlso Not Fixture.IsLoading Then
@@ -453,6 +453,91 @@ Partial Public Class PersWiz
         ' Any new change makes the redo history invalid.
         RedoStack.Clear()
         ERedo.Enabled = False
+        EUndo.Enabled = EUndo.Visible AndAlso UndoStack.Count > 1
+    End Sub
+
+    ''' <summary>
+    ''' Undo: the newest snapshot (the fixture as it is) goes to the redo stack, and a copy of the
+    ''' one before it becomes the fixture.
+    ''' </summary>
+    Private Sub EUndo_Click(sender As Object, e As EventArgs) Handles EUndo.Click
+        If UndoStack.Count < 2 Then Return
+        RedoStack.Insert(0, UndoStack(0))
+        UndoStack.RemoveAt(0)
+        RestoreSnapshot(UndoStack(0))
+    End Sub
+
+    ''' <summary>
+    ''' Redo: the newest redo snapshot goes back on the undo stack and a copy of it becomes the
+    ''' fixture.
+    ''' </summary>
+    Private Sub ERedo_Click(sender As Object, e As EventArgs) Handles ERedo.Click
+        If RedoStack.Count = 0 Then Return
+        UndoStack.Insert(0, RedoStack(0))
+        RedoStack.RemoveAt(0)
+        RestoreSnapshot(UndoStack(0))
+    End Sub
+
+    Private Sub RestoreSnapshot(Snapshot As Fixture)
+        Fixture = New Fixture(Snapshot)
+        FTClearSelected()
+        UpdateWheelMappings()
+        LoadFixtureTree()
+        RefreshCreated()
+        SetWindowTitle()
+        EUndo.Enabled = EUndo.Visible AndAlso UndoStack.Count > 1
+        ERedo.Enabled = ERedo.Visible AndAlso RedoStack.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' The tree items the Edit and context menus' Copy and Cut keep for Paste.
+    ''' </summary>
+    Private _TreeClipboard As New List(Of Object)
+
+    ''' <summary>
+    ''' The text box that has the focus, or Nothing; the Edit menu's Cut, Copy and Paste act on its
+    ''' text, since their shortcuts take Ctrl+X, C and V from it.
+    ''' </summary>
+    Private Function FocusedTextBox() As TextBoxBase
+        Dim Focused As Control = ActiveControl
+        While TypeOf Focused Is ContainerControl AndAlso DirectCast(Focused, ContainerControl).ActiveControl IsNot Nothing
+            Focused = DirectCast(Focused, ContainerControl).ActiveControl
+        End While
+        Return TryCast(Focused, TextBoxBase)
+    End Function
+
+    Private Sub ECopy_Click(sender As Object, e As EventArgs) Handles ECopy.Click, FCCopy.Click, FRCCopy.Click
+        If sender Is ECopy AndAlso FocusedTextBox() IsNot Nothing Then
+            FocusedTextBox().Copy()
+        Else
+            _TreeClipboard = New List(Of Object)(_FixtureTreeSelected)
+        End If
+    End Sub
+
+    Private Sub ECut_Click(sender As Object, e As EventArgs) Handles ECut.Click, FCCut.Click, FRCCut.Click
+        If sender Is ECut AndAlso FocusedTextBox() IsNot Nothing Then
+            FocusedTextBox().Cut()
+        Else
+            _TreeClipboard = New List(Of Object)(_FixtureTreeSelected)
+            DeleteSelected()
+            RefreshCreated()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds copies of the kept items under the selected node (Edit menu) or the right-clicked one
+    ''' (context menus); on a function they go to its attribute or condition.
+    ''' </summary>
+    Private Sub EPaste_Click(sender As Object, e As EventArgs) Handles EPaste.Click, AttrPaste.Click, CCPaste.Click, FCPaste.Click, FRCPaste.Click
+        If sender Is EPaste AndAlso FocusedTextBox() IsNot Nothing Then
+            FocusedTextBox().Paste()
+            Return
+        End If
+        Dim Target As FixtureNode = If(sender Is EPaste, TryCast(FixtureTree.SelectedNode, FixtureNode), _ContextNode)
+        If Target IsNot Nothing AndAlso Target.Type = "Function" Then Target = Target.Parent
+        For Each Item In _TreeClipboard
+            AddToTree(Target, Item)
+        Next
     End Sub
 
     Private Sub CheckOut(sender As Object, e As EventArgs) Handles VSSCheckOutIn.Click

@@ -106,6 +106,7 @@ namespace Weltezo.Personality
         }
 
         [Category("General")]
+        [TypeConverter("Personality_Builder.ManufacturerList, PersonalityBuilder")]
         public string Company
         {
             get { return company; }
@@ -506,6 +507,14 @@ namespace Weltezo.Personality
         public void SetCurrentVersion()
         {
             Date = DateTime.Now.ToString("dd-MM-yy", CultureInfo.InvariantCulture);
+        }
+
+        /// <summary>
+        /// Takes the entry out of its fixture.
+        /// </summary>
+        public void Remove()
+        {
+            ((Fixture)Parent).History.Remove(this);
         }
 
         public static History FromXml(Fixture parent, XPathNavigator node)

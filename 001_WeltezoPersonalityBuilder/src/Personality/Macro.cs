@@ -49,6 +49,14 @@ namespace Weltezo.Personality
             return macro;
         }
 
+        /// <summary>
+        /// Takes the macro out of its fixture.
+        /// </summary>
+        public void Remove()
+        {
+            ((Fixture)Parent).Macros.Remove(this);
+        }
+
         public static Macro FromXml(Fixture parent, XPathNavigator node)
         {
             var macro = new Macro(parent);
@@ -128,6 +136,14 @@ namespace Weltezo.Personality
         {
             get { return dmxValue; }
             set { SetField(ref dmxValue, value, "Value"); }
+        }
+
+        /// <summary>
+        /// Takes the step out of its macro.
+        /// </summary>
+        public void Remove()
+        {
+            ((Macro)Parent).Steps.Remove(this);
         }
 
         public static MacroStep FromXml(Macro parent, XPathNavigator node)

@@ -170,6 +170,14 @@ namespace Weltezo.Personality
             }
         }
 
+        /// <summary>
+        /// Takes the mode out of its fixture.
+        /// </summary>
+        public void Remove()
+        {
+            ((Fixture)Parent).Modes.Remove(this);
+        }
+
         public static Mode FromXml(Fixture parent, XPathNavigator node)
         {
             var mode = new Mode(parent);
@@ -397,6 +405,17 @@ namespace Weltezo.Personality
         }
 
         /// <summary>
+        /// Takes the mode attribute out of its mode's attributes or cell master.
+        /// </summary>
+        public void Remove()
+        {
+            if (!((Mode)Parent).Attributes.Remove(this))
+            {
+                ((Mode)Parent).CellMaster.Remove(this);
+            }
+        }
+
+        /// <summary>
         /// Reads a mode attribute; its root is the attribute of the mode's fixture with the id
         /// read (a template mode, without fixture, keeps the id alone).
         /// </summary>
@@ -615,6 +634,14 @@ namespace Weltezo.Personality
         {
             get { return attributeId; }
             set { SetField(ref attributeId, value, "AttributeId"); }
+        }
+
+        /// <summary>
+        /// Takes the link out of its cell.
+        /// </summary>
+        public void Remove()
+        {
+            ((ModeCell)Parent).AttributeLinks.Remove(this);
         }
 
         public static AttributeLink FromXml(ModeCell parent, XPathNavigator node)

@@ -88,6 +88,14 @@ namespace Weltezo.Personality
             return Name;
         }
 
+        /// <summary>
+        /// Takes the group out of its fixture.
+        /// </summary>
+        public void Remove()
+        {
+            ((Fixture)Parent).Palettes.Remove(this);
+        }
+
         public static PaletteGroup FromXml(Fixture parent, XPathNavigator node)
         {
             var group = new PaletteGroup(parent);
@@ -202,6 +210,14 @@ namespace Weltezo.Personality
             {
                 GroupFixture.OnElementChanged();
             }
+        }
+
+        /// <summary>
+        /// Takes the palette out of its group.
+        /// </summary>
+        public void Remove()
+        {
+            ((PaletteGroup)Parent).Remove(this);
         }
 
         public static Palette FromXml(PaletteGroup parent, XPathNavigator node)
@@ -353,6 +369,14 @@ namespace Weltezo.Personality
             {
                 palette.GroupFixture.OnElementChanged();
             }
+        }
+
+        /// <summary>
+        /// Takes the set out of its palette.
+        /// </summary>
+        public void Remove()
+        {
+            ((Palette)Parent).Code.Remove(this);
         }
 
         public static PaletteSet FromXml(Palette parent, XPathNavigator node)

@@ -1,0 +1,157 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Personality_Builder
+Imports Weltezo.Personality
+Imports Weltezo.Personality.Builder.Extensions
+Imports Weltezo.Personality.Builder.Helpers
+
+''' <summary>
+''' Editing the fixture tree: adding from the pick-lists, moving, deleting, cut/copy/paste and
+''' undo/redo, each through the control events the program joins.
+''' </summary>
+Public Class TreeEditingTests
+
+    Private Shared Sub Raise(Target As Control, Name As String, Args As EventArgs)
+        Dim Method = Target.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType()}, Nothing)
+        Method.Invoke(Target, {Args})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function NodeOf(Item As Object) As FixtureNode
+        Return DirectCast(TagExtension.GetTag(Item), FixtureNode)
+    End Function
+
+    ''' <summary>A left press on the node, as the user's click reaches the tree.</summary>
+    Private Shared Sub Press(Wiz As PersWiz, Item As Object)
+        Raise(Wiz.FixtureTree, "OnMouseDown", MouseAt(Item, MouseButtons.Left))
+    End Sub
+
+    Private Shared Function MouseAt(Item As Object, Button As MouseButtons) As MouseEventArgs
+        Dim Node = NodeOf(Item)
+        Node.EnsureVisible()
+        Application.DoEvents()
+        Return New MouseEventArgs(Button, 1, Node.Bounds.X + 2, Node.Bounds.Y + Node.Bounds.Height \ 2, 0)
+    End Function
+
+    ''' <summary>
+    ''' A right click on the node: the press selects it, and the release makes it the context node
+    ''' before showing the menu (which waits for the user, so the test sets the context node and
+    ''' clicks the menu item itself).
+    ''' </summary>
+    Private Shared Sub RightClick(Wiz As PersWiz, Item As Object)
+        Raise(Wiz.FixtureTree, "OnMouseDown", MouseAt(Item, MouseButtons.Right))
+        GetType(PersWiz).GetField("_ContextNode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Wiz, NodeOf(Item))
+    End Sub
+
+    ''' <summary>Double-clicks the list item holding Data, as the user adds it from a pick-list.</summary>
+    Private Shared Sub DoubleClickItem(List As ListView, Data As Object)
+        Dim Item = List.Items.Cast(Of TemplateListItem).First(Function(I) I.Data Is Data)
+        Item.Focused = True
+        Raise(List, "OnDoubleClick", EventArgs.Empty)
+    End Sub
+
+    Private Shared Function TheFixture(Wiz As PersWiz) As Fixture
+        Return DirectCast(GetPrivate(Wiz, "Fixture"), Fixture)
+    End Function
+
+    ''' <summary>Adds the template attribute Name by double-click and returns the fixture's copy.</summary>
+    Private Shared Function AddAttribute(Wiz As PersWiz, Name As String) As Attribute
+        Dim Template = Wiz.AttributeList.Items.Cast(Of TemplateListItem).First(Function(I) I.Text = Name).Data
+        DoubleClickItem(Wiz.AttributeList, Template)
+        Return TheFixture(Wiz).Attributes.Last()
+    End Function
+
+    <Fact>
+    Public Sub DoubleClickingAnAttributeTemplatePutsACopyUnderAttributes()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Template = Wiz.AttributeList.Items.Cast(Of TemplateListItem).First(Function(I) I.Text = "Dimmer").Data
+            DoubleClickItem(Wiz.AttributeList, Template)
+            Dim Added = TheFixture(Wiz).Attributes.Single()
+            Assert.NotSame(Template, Added)
+            Assert.Equal("Dimmer", Added.Name)
+            Assert.Same(Added, DirectCast(TheFixture(Wiz).Attributes.GetTag(), TreeNode).Nodes.Cast(Of FixtureNode).Single().Data)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AFunctionDraggedIntoAConditionMovesThere()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            RightClick(Wiz, Dimmer)
+            Wiz.AddCondition.PerformClick()
+            Dim Condition = Dimmer.Conditions.Single()
+            Dim Func = Dimmer.Functions.Single()
+            Press(Wiz, Func)
+            Dim Data As New DataObject()
+            Data.SetData(GetType(FixtureNode), NodeOf(Func))
+            Data.SetData(Func)
+            Dim Target = NodeOf(Condition)
+            Dim Point = Wiz.FixtureTree.PointToScreen(New Drawing.Point(Target.Bounds.X + 2, Target.Bounds.Y + 2))
+            Raise(Wiz.FixtureTree, "OnDragDrop", New DragEventArgs(Data, 0, Point.X, Point.Y, DragDropEffects.Copy, DragDropEffects.Copy))
+            Assert.Contains(Func, Condition)
+            Assert.Same(Target, NodeOf(Func).Parent)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteFromAContextMenuRemovesTheItemAndItsNode()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Fix = TheFixture(Wiz)
+            Fix.Macros.Add(New Macro(Fix) With {.Name = "Reset"})
+            Dim Root = NodeOf(Fix.Macros.Single()).Parent
+            RightClick(Wiz, Fix.Macros.Single())
+            Wiz.MacroRemovePop.PerformClick()
+            Assert.Empty(Fix.Macros)
+            Assert.Equal(0, Root.Nodes.Count)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CutThenPasteMovesAFunctionToAnotherAttributeWithANewId()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            Dim Pan = AddAttribute(Wiz, "Pan")
+            Dim Func = Dimmer.Functions.Single()
+            Press(Wiz, Func)
+            Wiz.ECut.PerformClick()
+            Assert.Empty(Dimmer.Functions)
+            Press(Wiz, Pan)
+            Wiz.FixtureTree.SelectedNode = NodeOf(Pan)
+            Wiz.EPaste.PerformClick()
+            Dim Pasted = Pan.Functions.Last()
+            Assert.Equal("Dimmer", Pasted.Name)
+            Assert.Equal(2, Pasted.Id)
+            Assert.Same(NodeOf(Pan), NodeOf(Pasted).Parent)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UndoAfterAnEditBringsTheFixtureBackAndRedoRepeatsIt()
+        Dim Wiz = OpenPersWiz()
+        Try
+            AddAttribute(Wiz, "Dimmer")
+            CallPrivate(Wiz, "EUndo_Click", Nothing, EventArgs.Empty)
+            Assert.Empty(TheFixture(Wiz).Attributes)
+            Assert.Equal(0, DirectCast(TheFixture(Wiz).Attributes.GetTag(), TreeNode).Nodes.Count)
+            CallPrivate(Wiz, "ERedo_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("Dimmer", TheFixture(Wiz).Attributes.Single().Name)
+            Assert.Equal(1, DirectCast(TheFixture(Wiz).Attributes.GetTag(), TreeNode).Nodes.Count)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+End Class
