@@ -154,4 +154,162 @@ Public Class TreeEditingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AModeDroppedOnAModeAddsACell()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Fix = TheFixture(Wiz)
+            Fix.Modes.Add(New Mode(Fix) With {.Name = "Standard"})
+            Fix.Modes.Add(New Mode(Fix) With {.Name = "Pixel"})
+            Dim Data As New DataObject()
+            Data.SetData(GetType(FixtureNode), NodeOf(Fix.Modes(1)))
+            Data.SetData(Fix.Modes(1))
+            Dim Target = NodeOf(Fix.Modes(0))
+            Target.EnsureVisible()
+            Application.DoEvents()
+            Dim Point = Wiz.FixtureTree.PointToScreen(New Drawing.Point(Target.Bounds.X + 2, Target.Bounds.Y + 2))
+            Raise(Wiz.FixtureTree, "OnDragDrop", New DragEventArgs(Data, 0, Point.X, Point.Y, DragDropEffects.Copy, DragDropEffects.Copy))
+            Assert.Equal("Pixel", Fix.Modes(0).Cells.Single().ModeName)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ANodeLabelEditRenamesItsItem()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            Wiz.FixtureTree.SelectedNode = NodeOf(Dimmer)
+            Raise(Wiz.FixtureTree, "OnKeyDown", New KeyEventArgs(Keys.F2))
+            Wiz.FixtureTree.Controls.OfType(Of TextBox)().Single().Text = "Intensity"
+            NodeOf(Dimmer).EndEdit(False)
+            Application.DoEvents()
+            Assert.Equal("Intensity", Dimmer.Name)
+            Assert.Equal("Intensity", NodeOf(Dimmer).Text)
+            Assert.Equal("Intensity", Wiz.CreatedList.Items(0).Text)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheFixturesManufacturerOffersTheMakersOfTheList()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Wiz.FixtureTree.SelectedNode = Wiz.FixtureTree.Nodes(0)
+            Dim Company = TypeDescriptor.GetProperties(Wiz.PropertyGrid.SelectedObject)("Company")
+            Assert.Contains("Prototype", Company.Converter.GetStandardValues().Cast(Of String)())
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GenericDeleteRemovesAHistoryEntry()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Fix = TheFixture(Wiz)
+            DoubleClickItem(Wiz.HistoriesList, Wiz.HistoriesList.Items.Cast(Of TemplateListItem).First().Data)
+            Assert.Empty(Fix.History)
+            Wiz.FixtureTree.SelectedNode = NodeOf(Fix.History)
+            DoubleClickItem(Wiz.HistoriesList, Wiz.HistoriesList.Items.Cast(Of TemplateListItem).First().Data)
+            RightClick(Wiz, Fix.History.Single())
+            Wiz.GRemove.PerformClick()
+            Assert.Empty(Fix.History)
+            Assert.Equal(0, NodeOf(Fix.History).Nodes.Count)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheDeleteKeyDeletesTheSelectedConditionButNotTheElse()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            RightClick(Wiz, Dimmer)
+            Wiz.AddCondition.PerformClick()
+            Press(Wiz, Dimmer.ElseCondition)
+            Raise(Wiz.FixtureTree, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            Assert.Single(Dimmer.Conditions)
+            Press(Wiz, Dimmer.Conditions.Single())
+            Raise(Wiz.FixtureTree, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            Assert.Empty(Dimmer.Conditions)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MacroAddStepAndModeAutoOffset()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Fix = TheFixture(Wiz)
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            Fix.Macros.Add(New Macro(Fix) With {.Name = "Reset"})
+            RightClick(Wiz, Fix.Macros.Single())
+            Wiz.MacroAddPalettePop.PerformClick()
+            Assert.Single(Fix.Macros.Single().Steps)
+            Fix.Modes.Add(New Mode(Fix) With {.Name = "Standard"})
+            Dim Standard = Fix.Modes.Single()
+            Standard.Attributes.Add(New ModeAttribute(Standard, Dimmer) With {.ChannelOffset = "7"})
+            RightClick(Wiz, Standard)
+            Wiz.ModeOffset.PerformClick()
+            Assert.Equal("1", Standard.Attributes.Single().ChannelOffset)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CopyPastedOnAFunctionGoesToItsAttribute()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            Dim Func = Dimmer.Functions.Single()
+            Press(Wiz, Func)
+            Wiz.ECopy.PerformClick()
+            RightClick(Wiz, Func)
+            Wiz.FCPaste.PerformClick()
+            Assert.Equal({1, 2}, Dimmer.Functions.Select(Function(F) F.Id).ToArray())
+            Assert.Same(NodeOf(Dimmer), NodeOf(Dimmer.Functions(1)).Parent)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WithATextBoxFocusedCutAndPasteActOnItsText()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            Press(Wiz, Dimmer)
+            Wiz.ViewTabPages.SelectedTab = Wiz.AssignStart.Parent
+            Wiz.AssignStart.Text = "12"
+            Wiz.AssignStart.Focus()
+            Wiz.AssignStart.SelectAll()
+            Application.DoEvents()
+            Wiz.ECut.PerformClick()
+            Assert.Equal("", Wiz.AssignStart.Text)
+            Wiz.EPaste.PerformClick()
+            Assert.Equal("12", Wiz.AssignStart.Text)
+            Assert.Single(TheFixture(Wiz).Attributes)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UndoStaysBehindTheFeatureGate()
+        Dim Wiz = OpenPersWiz()
+        Try
+            AddAttribute(Wiz, "Dimmer")
+            Assert.False(Wiz.EUndo.Visible)
+            Assert.False(Wiz.EUndo.Enabled)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
 End Class
