@@ -204,6 +204,7 @@ Partial Public Class PersWiz
         ' A cancelled dialog leaves the current mapping unchanged.
         If OpenFileDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             PearlMapping.Load(New FileInfo(OpenFileDlg.FileName))
+            LoadPearlWheelMapping()
         End If
 
     End Sub
@@ -227,7 +228,7 @@ Partial Public Class PersWiz
                                                                                                       PWM_B7_W2.SelectedIndexChanged, _
                                                                                                       PWM_B8_W2.SelectedIndexChanged, _
                                                                                                       PWM_B9_W2.SelectedIndexChanged, _
-                                                                                                      PWM_B10_W2.SelectedIndexChanged
+                                                                                                      PWM_B10_W2.SelectedIndexChanged, PWM_Unassigned.SelectedIndexChanged
 
         ' SelectedItem is Nothing after ClearSelected, so LoadPearlDetails can receive Nothing.
         LoadPearlDetails(sender.SelectedItem)
@@ -253,7 +254,7 @@ Partial Public Class PersWiz
                                                                                                               PWM_B7_W2.MouseMove, _
                                                                                                               PWM_B8_W2.MouseMove, _
                                                                                                               PWM_B9_W2.MouseMove, _
-                                                                                                              PWM_B10_W2.MouseMove
+                                                                                                              PWM_B10_W2.MouseMove, PWM_Unassigned.MouseMove
         If ((e.Button And MouseButtons.Left) = MouseButtons.Left) AndAlso dragBoxFromMouseDown <> Rectangle.Empty AndAlso Not dragBoxFromMouseDown.Contains(e.X, e.Y) Then
             If Not sender.SelectedItem Is Nothing Then
                 DoDragDrop(sender.SelectedItem, DragDropEffects.Move)
@@ -283,7 +284,7 @@ Partial Public Class PersWiz
                                                                                                               PWM_B7_W2.MouseDown, _
                                                                                                               PWM_B8_W2.MouseDown, _
                                                                                                               PWM_B9_W2.MouseDown, _
-                                                                                                              PWM_B10_W2.MouseDown
+                                                                                                              PWM_B10_W2.MouseDown, PWM_Unassigned.MouseDown
         ' A 1 by 1 box at the press point. A drag starts only once the pointer leaves it, so a
         ' click without movement never starts a drag.
         dragBoxFromMouseDown = New Rectangle(e.X, e.Y, 1, 1)
@@ -308,7 +309,7 @@ Partial Public Class PersWiz
                                                                                                           PWM_B7_W2.DragOver, _
                                                                                                           PWM_B8_W2.DragOver, _
                                                                                                           PWM_B9_W2.DragOver, _
-                                                                                                          PWM_B10_W2.DragOver
+                                                                                                          PWM_B10_W2.DragOver, PWM_Unassigned.DragOver
         ' Only a plain Attribute can be dropped on these lists; a ModeAttribute drag shows no drop
         ' effect here, unlike the other wheel layout.
         If e.Data.GetData(GetType(Weltezo.Personality.Attribute)) IsNot Nothing Then
@@ -338,7 +339,7 @@ Partial Public Class PersWiz
                                                                                                              PWM_B7_W2.DragDrop, _
                                                                                                              PWM_B8_W2.DragDrop, _
                                                                                                              PWM_B9_W2.DragDrop, _
-                                                                                                             PWM_B10_W2.DragDrop
+                                                                                                             PWM_B10_W2.DragDrop, PWM_Unassigned.DragDrop
 
         If e.Data.GetData(GetType(Weltezo.Personality.Attribute)) IsNot Nothing Then
 
@@ -428,6 +429,7 @@ Partial Public Class PersWiz
 
         ' The custom-wheel box is enabled only for a ModeAttribute while the filter is on; any
         ' other selection leaves it cleared and disabled.
+        _WMSelectedAttribute = Nothing
         CustomChk.Checked = False
         CustomChk.Enabled = False
 
@@ -915,6 +917,9 @@ Partial Public Class PersWiz
 
         ' The same rules as DWM_MouseDown apply, so keyboard selection updates the custom-wheel
         ' box the same way a mouse press does.
+        ' A selection cleared on leaving the list (as when CustomChk is clicked) keeps the box.
+        If sender.SelectedItem Is Nothing Then Return
+        _WMSelectedAttribute = Nothing
         CustomChk.Checked = False
         CustomChk.Enabled = False
 
@@ -960,7 +965,7 @@ Partial Public Class PersWiz
 
     End Sub
 
-    Private Sub PearlFilterOnOff_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PearlFilterOnOff_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PearlFilterOnOff.CheckedChanged
         FilterOnOff.Checked = sender.Checked
     End Sub
 

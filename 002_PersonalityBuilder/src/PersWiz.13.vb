@@ -513,7 +513,7 @@ Partial Public Class PersWiz
     ''' <summary>
     ''' The menu check always mirrors the stored setting after toggling.
     ''' </summary>
-    Private Sub MnuSaveWheelMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSaveWheelMap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSaveWheelMap.Click
 
         PersonalityHelper.SaveWheelMapping = Not PersonalityHelper.SaveWheelMapping
         MnuSaveWheelMap.Checked = PersonalityHelper.SaveWheelMapping

@@ -85,6 +85,8 @@ Partial Public Class PersWiz
                                     Command = WMUnassigned
                             End Select
                         End If
+                        ' A bank with no list box of its own goes to the unassigned list.
+                        If Command Is Nothing Then Command = WMUnassigned
 
                         Command.DisplayMember = "Name"
                         Command.ValueMember = "ID"
@@ -242,6 +244,8 @@ Partial Public Class PersWiz
 
             ' The wheel part of the name is the numeric value of the PearlWheelType.
             Dim Command As Object = EvalControl(ConList, "PWM_B" & Bank & "_W" & CInt(Pearl.Wheel))
+            ' A wheel with no list box (0 when unset) goes to the unassigned list.
+            If Command Is Nothing Then Command = PWM_Unassigned
 
             'Add the element to the mapping listbox
             Command.DisplayMember = "Name"
