@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports Personality_Builder
 Imports Weltezo.Personality
-Imports Weltezo.Personality.Builder
 Imports Weltezo.Personality.Builder.Helpers
 Imports Weltezo.Personality.Converters
 
@@ -221,6 +220,7 @@ Public Class WheelMappingTests
             Wiz.MnuSaveWheelMap.PerformClick()
             Wiz.MenuItem3.PerformClick()
             Wiz.Close()
+            PersonalityHelper.SaveWheelMapping = False
 
             Wiz = OpenPersWiz(Home)
             Assert.True(Wiz.MnuSaveWheelMap.Checked)
