@@ -525,14 +525,16 @@ Partial Public Class PersWiz
     ''' extension. A missing file and a failure to open both end in the same message, and failures
     ''' are also logged.
     ''' </summary>
-    Private Sub QuickStartGuideMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub QuickStartGuideMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickStartGuideMenu.Click
 
         Dim GuidePath As String = Path.Combine(Application.StartupPath, "Quick Start Guide.rtf")
         Dim ErrorMessage As String = String.Empty
 
         Try
             If File.Exists(GuidePath) Then
-                Process.Start(GuidePath)
+                ' Under Mono the shell runs the file itself (Access denied), so the desktop's opener is
+                ' called.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & GuidePath & """") Else Process.Start(GuidePath)
             Else
                 ErrorMessage = "Could not find ""Quick Start Guide.rtf"""
             End If

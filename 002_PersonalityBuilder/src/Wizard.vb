@@ -21,6 +21,7 @@ Public Class Wizard
                     Is16bit = True
                 End If
             Next
+            DefaultDmxGrp.AutoOffset()
             ' For example, 12 channels with at least one 16-bit attribute gives "12 DMX, 16bit".
             DefaultDmxGrp.Name = $"{DefaultDmxGrp.Channels} DMX, {IIf(Is16bit, 16, 8)}bit"
         End If
@@ -64,7 +65,7 @@ Public Class Wizard
     Private Sub Add_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Add_Button.Click
 
         For Each SelectedAttribute As TemplateListItem In AvailableAttributesList.SelectedItems
-            Dim NewFixtureAttribute As New Attribute(DirectCast(SelectedAttribute.Data, Fixture))
+            Dim NewFixtureAttribute As New Attribute(_Fixture, DirectCast(SelectedAttribute.Data, Attribute))
 
             _Fixture.Attributes.Add(NewFixtureAttribute)
 
@@ -73,7 +74,7 @@ Public Class Wizard
                 .Data = NewFixtureAttribute
                 .AuthorisedNodes = "#AttributeRoot"
                 .Type = "Attribute"
-                .ImageIndex = SelectedAttribute.ImageIndex
+                .ImageKey = SelectedAttribute.ImageKey
                 ' The Wingdings font on this subitem is what DrawSubItem draws the 16-bit glyph
                 ' with.
                 .SubItems.Add(String.Empty, .ForeColor, .BackColor, New Font("Wingdings", 12))

@@ -10,6 +10,7 @@ Public Class WizardAttributeControl
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        SelectedFunctionsList.SmallImageList = ColourImages
         Attribute = Attrib
     End Sub
 
@@ -96,6 +97,75 @@ Public Class WizardAttributeControl
             Next
         End If
 
+    End Sub
+
+    Private Sub Add_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Add_Button.Click
+
+        For Each SelectedFunction As Helpers.TemplateListItem In AvailableFunctionsList.SelectedItems
+            Dim NewFunction As New [Function](_Attrib, DirectCast(SelectedFunction.Data, [Function]))
+            ' As a function dropped on the tree: its Id made unique within the attribute.
+            NewFunction.Id = _Attrib.GetUniqueFunctionId(NewFunction.Id)
+            _Attrib.Functions.Add(NewFunction)
+
+            Dim NewListItem As New Helpers.TemplateListItem(NewFunction.Name)
+            With NewListItem
+                .Data = NewFunction
+                .AuthorisedNodes = "#Attribute"
+                .Type = "Function"
+                .ImageIndex = SelectedFunction.ImageIndex
+                ' The list view rows keep the order of the attribute's functions, which the move
+                ' and remove handlers rely on.
+                SelectedFunctionsList.Items.Insert(_Attrib.Functions.IndexOf(NewFunction), NewListItem)
+            End With
+        Next
+
+    End Sub
+
+    Private Sub Remove_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Remove_Button.Click
+
+        For Each RemoveFunctionItem As Helpers.TemplateListItem In SelectedFunctionsList.SelectedItems
+            RemoveFunctionItem.Data.Remove()
+            RemoveFunctionItem.Remove()
+        Next
+
+    End Sub
+
+    Private Sub RemoveAll_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveAll_Button.Click
+
+        SelectedFunctionsList.Items.Clear()
+        _Attrib.Functions.Clear()
+
+    End Sub
+
+    Private Sub MoveUp_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveUp_Button.Click
+        For Each SelectedFunction As Helpers.TemplateListItem In SelectedFunctionsList.SelectedItems
+            If SelectedFunction.Index = 0 Then Return
+            Dim SelectedFunctionIndex As Integer = SelectedFunction.Index
+            SelectedFunction.Data.Remove()
+            SelectedFunction.Remove()
+            _Attrib.Functions.Insert(SelectedFunctionIndex - 1, SelectedFunction.Data)
+            SelectedFunctionsList.Items.Insert(SelectedFunctionIndex - 1, SelectedFunction)
+        Next
+    End Sub
+
+    Private Sub MoveDown_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveDown_Button.Click
+        For i As Integer = SelectedFunctionsList.SelectedItems.Count - 1 To 0 Step -1
+            Dim SelectedFunction As Helpers.TemplateListItem = DirectCast(SelectedFunctionsList.SelectedItems(i), Helpers.TemplateListItem)
+            If SelectedFunction.Index >= SelectedFunctionsList.Items.Count - 1 Then Exit For
+            Dim SelectedFunctionIndex As Integer = SelectedFunction.Index
+            SelectedFunction.Data.Remove()
+            SelectedFunction.Remove()
+            _Attrib.Functions.Insert(SelectedFunctionIndex + 1, SelectedFunction.Data)
+            SelectedFunctionsList.Items.Insert(SelectedFunctionIndex + 1, SelectedFunction)
+        Next
+    End Sub
+
+    Private Sub SelectedFunctionsList_DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles SelectedFunctionsList.DrawColumnHeader
+        e.DrawDefault = True
+    End Sub
+
+    Private Sub SelectedFunctionsList_DrawSubItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewSubItemEventArgs) Handles SelectedFunctionsList.DrawSubItem
+        e.DrawDefault = True
     End Sub
 
 End Class
