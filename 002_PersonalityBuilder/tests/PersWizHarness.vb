@@ -2,6 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Personality_Builder
 Imports Weltezo.General.ExceptionHandling
+Imports Weltezo.Personality
 Imports Weltezo.Personality.Builder
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -19,10 +20,14 @@ Public Module PersWizHarness
     ''' <summary>
     ''' Shows a new PersWiz (its Load runs the start-up) with the config under ConfigHome. The test
     ''' host is the program here, so the files the program keeps beside it are taken from the test
-    ''' folder, and no error log is written into the host's folder.
+    ''' folder, and no error log is written into the host's folder. The settings start as in a new
+    ''' process.
     ''' </summary>
     Public Function OpenPersWiz(Optional ConfigHome As String = Nothing) As PersWiz
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", If(ConfigHome, NewFolder()))
+        PersonalityHelper.DMXInputType = PersonalityHelper.DMXInputTypes.Decimal
+        PersonalityHelper.StartupType = PersonalityHelper.StartupTypes.Template
+        PersonalityHelper.SaveWheelMapping = False
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
         ExceptionManager.Manager.DisableLogging = True
         File.Copy("PearlMapping.xml", Path.Combine(Application.StartupPath, "PearlMapping.xml"), True)
