@@ -346,19 +346,11 @@ namespace Weltezo.Personality
             };
             foreach (XPathNavigator child in node.SelectChildren("Function", string.Empty))
             {
-                var function = ParseResults.Try(() => Function.FromXml(attribute, child));
-                if (function != null)
-                {
-                    attribute.Functions.Add(function);
-                }
+                ParseResults.ReadInto(attribute.Functions, () => Function.FromXml(attribute, child));
             }
             foreach (XPathNavigator child in node.SelectChildren("Condition", string.Empty))
             {
-                var condition = ParseResults.Try(() => Condition.FromXml(attribute, child));
-                if (condition != null)
-                {
-                    attribute.Conditions.Add(condition);
-                }
+                ParseResults.ReadInto(attribute.Conditions, () => Condition.FromXml(attribute, child));
             }
             return attribute;
         }

@@ -226,19 +226,19 @@ namespace Weltezo.Personality
                             Manual = ParseResults.Try(() => Manual.FromXml(this, child)) ?? Manual;
                             break;
                         case "History":
-                            AddRead(History, ParseResults.Try(() => Weltezo.Personality.History.FromXml(this, child)));
+                            ParseResults.ReadInto(History, () => Weltezo.Personality.History.FromXml(this, child));
                             break;
                         case "Attribute":
-                            AddRead(Attributes, ParseResults.Try(() => Attribute.FromXml(this, child)));
+                            ParseResults.ReadInto(Attributes, () => Attribute.FromXml(this, child));
                             break;
                         case "Mode":
-                            AddRead(Modes, ParseResults.Try(() => Mode.FromXml(this, child)));
+                            ParseResults.ReadInto(Modes, () => Mode.FromXml(this, child));
                             break;
                         case "Macro":
-                            AddRead(Macros, ParseResults.Try(() => Macro.FromXml(this, child)));
+                            ParseResults.ReadInto(Macros, () => Macro.FromXml(this, child));
                             break;
                         case "PaletteGroup":
-                            AddRead(Palettes, ParseResults.Try(() => PaletteGroup.FromXml(this, child)));
+                            ParseResults.ReadInto(Palettes, () => PaletteGroup.FromXml(this, child));
                             break;
                         case "Swatches":
                             ParseResults.Try<object>(() =>
@@ -261,14 +261,6 @@ namespace Weltezo.Personality
             }
             IsDirty = false;
             return results;
-        }
-
-        private static void AddRead<T>(IList<T> list, T item) where T : class
-        {
-            if (item != null)
-            {
-                list.Add(item);
-            }
         }
 
         /// <summary>

@@ -63,11 +63,7 @@ namespace Weltezo.Personality
             macro.Name = XmlForm.Text(node, "Name");
             foreach (XPathNavigator child in node.SelectChildren("MacroStep", string.Empty))
             {
-                MacroStep step = ParseResults.Try(() => MacroStep.FromXml(macro, child));
-                if (step != null)
-                {
-                    macro.Steps.Add(step);
-                }
+                ParseResults.ReadInto(macro.Steps, () => MacroStep.FromXml(macro, child));
             }
             return macro;
         }

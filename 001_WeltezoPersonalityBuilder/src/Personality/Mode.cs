@@ -187,11 +187,7 @@ namespace Weltezo.Personality
             mode.ReadAttributes(node, "CellMaster", mode.CellMaster);
             foreach (XPathNavigator child in node.SelectChildren("ModeCell", string.Empty))
             {
-                ModeCell cell = ParseResults.Try(() => ModeCell.FromXml(mode, child));
-                if (cell != null)
-                {
-                    mode.Cells.Add(cell);
-                }
+                ParseResults.ReadInto(mode.Cells, () => ModeCell.FromXml(mode, child));
             }
             return mode;
         }
@@ -200,11 +196,7 @@ namespace Weltezo.Personality
         {
             foreach (XPathNavigator child in node.Select(listName + "/ModeAttribute"))
             {
-                ModeAttribute attribute = ParseResults.Try(() => ModeAttribute.FromXml(this, child));
-                if (attribute != null)
-                {
-                    list.Add(attribute);
-                }
+                ParseResults.ReadInto(list, () => ModeAttribute.FromXml(this, child));
             }
         }
 
@@ -591,11 +583,7 @@ namespace Weltezo.Personality
             cell.position = XmlForm.Int(node, "Position");
             foreach (XPathNavigator child in node.SelectChildren("AttributeLink", string.Empty))
             {
-                AttributeLink link = ParseResults.Try(() => AttributeLink.FromXml(cell, child));
-                if (link != null)
-                {
-                    cell.AttributeLinks.Add(link);
-                }
+                ParseResults.ReadInto(cell.AttributeLinks, () => AttributeLink.FromXml(cell, child));
             }
             return cell;
         }

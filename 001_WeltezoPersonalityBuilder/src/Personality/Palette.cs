@@ -102,11 +102,7 @@ namespace Weltezo.Personality
             group.name = XmlForm.Text(node, "Name");
             foreach (XPathNavigator child in node.SelectChildren("Palette", string.Empty))
             {
-                Palette palette = ParseResults.Try(() => Palette.FromXml(group, child));
-                if (palette != null)
-                {
-                    group.Add(palette);
-                }
+                ParseResults.ReadInto(group, () => Palette.FromXml(group, child));
             }
             return group;
         }
@@ -228,11 +224,7 @@ namespace Weltezo.Personality
             palette.number = XmlForm.Int(node, "Number");
             foreach (XPathNavigator child in node.SelectChildren("PaletteSet", string.Empty))
             {
-                PaletteSet set = ParseResults.Try(() => PaletteSet.FromXml(palette, child));
-                if (set != null)
-                {
-                    palette.Code.Add(set);
-                }
+                ParseResults.ReadInto(palette.Code, () => PaletteSet.FromXml(palette, child));
             }
             return palette;
         }

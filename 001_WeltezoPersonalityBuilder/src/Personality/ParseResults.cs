@@ -53,5 +53,17 @@ namespace Weltezo.Personality.Validation
                 return null;
             }
         }
+
+        /// <summary>
+        /// Reads one child element through Try and adds it to the list, unless it was skipped.
+        /// </summary>
+        internal static void ReadInto<T>(ICollection<T> list, Func<T> read) where T : class
+        {
+            T item = Try(read);
+            if (item != null)
+            {
+                list.Add(item);
+            }
+        }
     }
 }

@@ -186,11 +186,7 @@ namespace Weltezo.Personality.FixtureResources
         {
             foreach (XPathNavigator child in node.SelectChildren("FixtureResourceItem", string.Empty))
             {
-                var item = ParseResults.Try(() => FixtureResourceItem.FromXml(this, child));
-                if (item != null)
-                {
-                    items.Add(item);
-                }
+                ParseResults.ReadInto(items, () => FixtureResourceItem.FromXml(this, child));
             }
         }
     }
