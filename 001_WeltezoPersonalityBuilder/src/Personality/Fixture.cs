@@ -78,7 +78,7 @@ namespace Weltezo.Personality
             {
                 Palettes.Add(new PaletteGroup(group, this));
             }
-            CopySwatches(source);
+            Swatches.ImportAll(source.Swatches);
             IsLoading = false;
             IsDirty = source.IsDirty;
         }
@@ -304,24 +304,6 @@ namespace Weltezo.Personality
             }
             Swatches.WriteXml(writer);
             writer.WriteEndElement();
-        }
-
-        /// <summary>
-        /// The swatch images are copied through their own XML form.
-        /// </summary>
-        private void CopySwatches(Fixture source)
-        {
-            var text = new StringBuilder();
-            using (XmlWriter writer = XmlWriter.Create(text, new XmlWriterSettings { ConformanceLevel = ConformanceLevel.Fragment }))
-            {
-                source.Swatches.WriteXml(writer);
-            }
-            if (text.Length > 0)
-            {
-                var node = new XPathDocument(new StringReader(text.ToString())).CreateNavigator();
-                node.MoveToFirstChild();
-                Swatches.ReadXml(node);
-            }
         }
     }
 

@@ -164,6 +164,17 @@ namespace Weltezo.Personality.FixtureResources
             }
         }
 
+        /// <summary>
+        /// Adds every resource of the source (another fixture's swatches) not held already.
+        /// </summary>
+        internal void ImportAll(SwatchCollection source)
+        {
+            foreach (var item in source.items)
+            {
+                Import(item);
+            }
+        }
+
         internal FixtureResourceItem Find(string id)
         {
             return items.FirstOrDefault(item => item.Id == id);
