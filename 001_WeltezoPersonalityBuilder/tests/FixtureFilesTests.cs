@@ -114,6 +114,31 @@ namespace Weltezo.Personality.Builder.Tests
         }
 
         [Fact]
+        public void AnElementChangesItsFixtureOnlyWhileTheFixtureHoldsIt()
+        {
+            var template = new Attribute(null) { Name = "Colour1" };
+            template.Functions.Add(new Function(template) { Name = "Red", Id = 1 });
+            template.Functions.Add(new Function(template) { Name = "Blue", Id = 2 });
+            var fixture = new Fixture();
+            int changes = 0;
+            fixture.Changed += (sender, e) => changes++;
+
+            fixture.Attributes.Add(new Attribute(fixture, template));
+            Assert.Equal(1, changes);
+
+            var group = new PaletteGroup(fixture);
+            group.Add(new Palette(group, fixture.Attributes[0].Functions[0], 0));
+            fixture.Palettes.Add(group);
+            group[0].Code[0].Level = 50;
+            Assert.Equal(3, changes);
+
+            Function removed = fixture.Attributes[0].Functions[1];
+            fixture.Attributes[0].Functions.Remove(removed);
+            removed.Name = "Gone";
+            Assert.Equal(4, changes);
+        }
+
+        [Fact]
         public void AllocateAttributeIdSkipsUsedIds()
         {
             var siblings = new BindingList<Attribute> { new Attribute(null) { Id = 3 }, new Attribute(null) { Id = 4 } };

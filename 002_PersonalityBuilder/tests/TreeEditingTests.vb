@@ -143,6 +143,9 @@ Public Class TreeEditingTests
         Dim Wiz = OpenPersWiz()
         Try
             AddAttribute(Wiz, "Dimmer")
+            AddAttribute(Wiz, "Pan")
+            CallPrivate(Wiz, "EUndo_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("Dimmer", TheFixture(Wiz).Attributes.Single().Name)
             CallPrivate(Wiz, "EUndo_Click", Nothing, EventArgs.Empty)
             Assert.Empty(TheFixture(Wiz).Attributes)
             Assert.Equal(0, DirectCast(TheFixture(Wiz).Attributes.GetTag(), TreeNode).Nodes.Count)

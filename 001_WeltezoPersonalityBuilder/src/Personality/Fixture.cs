@@ -346,6 +346,7 @@ namespace Weltezo.Personality
         internal Physical(Fixture parent)
         {
             Parent = parent;
+            Hold(this, parent, true);
         }
 
         internal Physical(Fixture parent, Physical source)
@@ -410,6 +411,7 @@ namespace Weltezo.Personality
         internal Manual(Fixture parent)
         {
             Parent = parent;
+            Hold(this, parent, true);
         }
 
         internal Manual(Fixture parent, Manual source)

@@ -30,13 +30,24 @@ namespace Weltezo.Personality
     }
 
     /// <summary>
+    /// An element that its parent holds once it is added to it (FixtureElement, PaletteGroup).
+    /// </summary>
+    internal interface IHeldElement
+    {
+        object Parent { get; }
+
+        bool IsHeld { get; set; }
+    }
+
+    /// <summary>
     /// Base of the personality's elements: a name, the element it belongs to, change
     /// notification that also marks the owning fixture as changed, and its own XML element.
     /// Elements keep reference equality.
     /// </summary>
-    public abstract class FixtureElement : IFixtureElement, INotifyPropertyChanged
+    public abstract class FixtureElement : IFixtureElement, INotifyPropertyChanged, IHeldElement
     {
         private string name = string.Empty;
+        private bool isHeld;
 
         [Category("General")]
         public virtual string Name
@@ -68,6 +79,44 @@ namespace Weltezo.Personality
             }
         }
 
+        bool IHeldElement.IsHeld
+        {
+            get { return isHeld; }
+            set { isHeld = value; }
+        }
+
+        /// <summary>
+        /// The fixture at the top of item's Parent chain when every element on the way is held by
+        /// its parent, else null: an element being built, a copy among them, is not yet part of
+        /// the fixture, and its changes are not the fixture's.
+        /// </summary>
+        internal static Fixture HeldFixture(object item)
+        {
+            var element = item as IHeldElement;
+            while (element != null && !(element is Fixture))
+            {
+                if (!element.IsHeld)
+                {
+                    return null;
+                }
+                item = element.Parent;
+                element = item as IHeldElement;
+            }
+            return item as Fixture;
+        }
+
+        /// <summary>
+        /// Marks item as held, or no longer held, when owner is its parent.
+        /// </summary>
+        internal static void Hold(object item, object owner, bool held)
+        {
+            var element = item as IHeldElement;
+            if (element != null && element.Parent == owner)
+            {
+                element.IsHeld = held;
+            }
+        }
+
         public event PropertyChangedEventHandler PropertyChanged;
 
         protected void OnPropertyChanged(string propertyName)
@@ -87,7 +136,7 @@ namespace Weltezo.Personality
             {
                 handler(this, e);
             }
-            var fixture = Fixture;
+            var fixture = HeldFixture(this);
             if (fixture != null && fixture != this)
             {
                 fixture.OnElementChanged();

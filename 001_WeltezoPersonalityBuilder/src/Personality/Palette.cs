@@ -13,9 +13,10 @@ namespace Weltezo.Personality
     /// <summary>
     /// A group of palettes; it is itself the list of its palettes.
     /// </summary>
-    public partial class PaletteGroup : BindingList<Palette>, IFixtureElement, INotifyPropertyChanged
+    public partial class PaletteGroup : HeldList<Palette>, IFixtureElement, INotifyPropertyChanged, IHeldElement
     {
         private string name = string.Empty;
+        private bool isHeld;
 
         public PaletteGroup(Fixture parent)
         {
@@ -54,9 +55,15 @@ namespace Weltezo.Personality
         [Browsable(false)]
         public object Parent { get; set; }
 
-        internal Fixture Fixture
+        protected override object Holder
         {
-            get { return Parent as Fixture; }
+            get { return this; }
+        }
+
+        bool IHeldElement.IsHeld
+        {
+            get { return isHeld; }
+            set { isHeld = value; }
         }
 
         public event PropertyChangedEventHandler PropertyChanged;
@@ -68,18 +75,20 @@ namespace Weltezo.Personality
             {
                 handler(this, e);
             }
-            if (Fixture != null)
+            var fixture = FixtureElement.HeldFixture(this);
+            if (fixture != null)
             {
-                Fixture.OnElementChanged();
+                fixture.OnElementChanged();
             }
         }
 
         protected override void OnListChanged(ListChangedEventArgs e)
         {
             base.OnListChanged(e);
-            if (Fixture != null && e.ListChangedType != ListChangedType.ItemChanged)
+            var fixture = FixtureElement.HeldFixture(this);
+            if (fixture != null && e.ListChangedType != ListChangedType.ItemChanged)
             {
-                Fixture.OnElementChanged();
+                fixture.OnElementChanged();
             }
         }
 
@@ -188,27 +197,6 @@ namespace Weltezo.Personality
         }
 
         /// <summary>
-        /// The fixture of the palette's group, which the Parent chain does not reach.
-        /// </summary>
-        internal Fixture GroupFixture
-        {
-            get
-            {
-                var group = Parent as PaletteGroup;
-                return group == null ? null : group.Fixture;
-            }
-        }
-
-        protected override void OnPropertyChanged(PropertyChangedEventArgs e)
-        {
-            base.OnPropertyChanged(e);
-            if (GroupFixture != null)
-            {
-                GroupFixture.OnElementChanged();
-            }
-        }
-
-        /// <summary>
         /// Takes the palette out of its group.
         /// </summary>
         public void Remove()
@@ -280,16 +268,6 @@ namespace Weltezo.Personality
             PaletteSet set = this.FirstOrDefault(s => s.Colour.HasValue);
             return set == null ? Color.Empty : set.Colour.Value;
         }
-
-        protected override void OnListChanged(ListChangedEventArgs e)
-        {
-            base.OnListChanged(e);
-            Fixture fixture = ((Palette)Owner).GroupFixture;
-            if (fixture != null && e.ListChangedType != ListChangedType.ItemChanged)
-            {
-                fixture.OnElementChanged();
-            }
-        }
     }
 
     /// <summary>
@@ -352,16 +330,6 @@ namespace Weltezo.Personality
         /// The colour of the function when it was set, kept so that a template palette has it.
         /// </summary>
         internal Color? Colour { get; private set; }
-
-        protected override void OnPropertyChanged(PropertyChangedEventArgs e)
-        {
-            base.OnPropertyChanged(e);
-            var palette = Parent as Palette;
-            if (palette != null && palette.GroupFixture != null)
-            {
-                palette.GroupFixture.OnElementChanged();
-            }
-        }
 
         /// <summary>
         /// Takes the set out of its palette.

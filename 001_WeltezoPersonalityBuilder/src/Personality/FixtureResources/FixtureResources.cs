@@ -149,18 +149,19 @@ namespace Weltezo.Personality.FixtureResources
         {
             var item = new FixtureResourceItem { Id = Guid.NewGuid().ToString("N"), Data = data };
             Import(item);
+            fixture.OnElementChanged();
             return item.Id;
         }
 
         /// <summary>
-        /// Adds the resource (another fixture's) unless one with its id is held already.
+        /// Adds the resource (another fixture's) unless one with its id is held already; the
+        /// function copy that brings it tells the fixture of the change once it is added.
         /// </summary>
         internal void Import(FixtureResourceItem item)
         {
             if (Find(item.Id) == null)
             {
                 items.Add(item);
-                fixture.OnElementChanged();
             }
         }
 
