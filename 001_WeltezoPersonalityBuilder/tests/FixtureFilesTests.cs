@@ -132,10 +132,16 @@ namespace Weltezo.Personality.Builder.Tests
             group[0].Code[0].Level = 50;
             Assert.Equal(3, changes);
 
+            var mode = new Mode(fixture);
+            mode.Attributes.Add(new ModeAttribute(mode, fixture.Attributes[0]));
+            fixture.Modes.Add(mode);
+            fixture.Attributes[0].Name = "Colour2";
+            Assert.Equal(5, changes);
+
             Function removed = fixture.Attributes[0].Functions[1];
             fixture.Attributes[0].Functions.Remove(removed);
             removed.Name = "Gone";
-            Assert.Equal(4, changes);
+            Assert.Equal(6, changes);
         }
 
         [Fact]

@@ -131,15 +131,23 @@ namespace Weltezo.Personality
 
         protected virtual void OnPropertyChanged(PropertyChangedEventArgs e)
         {
-            var handler = PropertyChanged;
-            if (handler != null)
-            {
-                handler(this, e);
-            }
+            RaisePropertyChanged(e);
             var fixture = HeldFixture(this);
             if (fixture != null && fixture != this)
             {
                 fixture.OnElementChanged();
+            }
+        }
+
+        /// <summary>
+        /// Tells the element's listeners alone, of a change that is another element's.
+        /// </summary>
+        protected void RaisePropertyChanged(PropertyChangedEventArgs e)
+        {
+            var handler = PropertyChanged;
+            if (handler != null)
+            {
+                handler(this, e);
             }
         }
 

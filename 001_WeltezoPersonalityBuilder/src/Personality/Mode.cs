@@ -314,7 +314,7 @@ namespace Weltezo.Personality
         {
             if (e.PropertyName == "Name" || e.PropertyName == "Group")
             {
-                OnPropertyChanged(e.PropertyName);
+                RaisePropertyChanged(new PropertyChangedEventArgs(e.PropertyName));
             }
         }
 
