@@ -300,7 +300,7 @@ Public Class R20Cls
 
     Private Shared Sub AddChannels(ByVal Channels As List(Of KeyValuePair(Of ModeAttribute, Integer())), ByVal Attributes As ModeAttributeList, ByVal Shift As Integer)
         For Each Attr As ModeAttribute In Attributes
-            Dim Offsets() As Integer = (From Entry In Attr.ChannelOffset.Split(","c) Where IsNumeric(Entry) Select CInt(Entry) + Shift).ToArray
+            Dim Offsets() As Integer = Attr.GetChannelOffsets().Select(Function(Offset) Offset + Shift).ToArray
             If Offsets.Length > 0 Then Channels.Add(New KeyValuePair(Of ModeAttribute, Integer())(Attr, Offsets))
         Next
     End Sub

@@ -141,9 +141,8 @@ Public Class WizardAttributeControl
         For Each SelectedFunction As Helpers.TemplateListItem In SelectedFunctionsList.SelectedItems
             If SelectedFunction.Index = 0 Then Return
             Dim SelectedFunctionIndex As Integer = SelectedFunction.Index
-            SelectedFunction.Data.Remove()
+            _Attrib.Functions.Move(SelectedFunction.Data, SelectedFunctionIndex - 1)
             SelectedFunction.Remove()
-            _Attrib.Functions.Insert(SelectedFunctionIndex - 1, SelectedFunction.Data)
             SelectedFunctionsList.Items.Insert(SelectedFunctionIndex - 1, SelectedFunction)
         Next
     End Sub
@@ -153,9 +152,8 @@ Public Class WizardAttributeControl
             Dim SelectedFunction As Helpers.TemplateListItem = DirectCast(SelectedFunctionsList.SelectedItems(i), Helpers.TemplateListItem)
             If SelectedFunction.Index >= SelectedFunctionsList.Items.Count - 1 Then Exit For
             Dim SelectedFunctionIndex As Integer = SelectedFunction.Index
-            SelectedFunction.Data.Remove()
+            _Attrib.Functions.Move(SelectedFunction.Data, SelectedFunctionIndex + 1)
             SelectedFunction.Remove()
-            _Attrib.Functions.Insert(SelectedFunctionIndex + 1, SelectedFunction.Data)
             SelectedFunctionsList.Items.Insert(SelectedFunctionIndex + 1, SelectedFunction)
         Next
     End Sub

@@ -376,7 +376,7 @@ namespace Weltezo.Personality
         /// <summary>
         /// The channels of ChannelOffset; entries that are no number are left out.
         /// </summary>
-        internal IEnumerable<int> GetChannelOffsets()
+        public IEnumerable<int> GetChannelOffsets()
         {
             foreach (string entry in channelOffset.Split(','))
             {
