@@ -44,6 +44,8 @@ Partial Public Class PersWiz
         If Me.CheckSave Then
             Fixture = Nothing
 
+            ' The selection is cleared first: under Mono it would stay on a detached node.
+            Me.FixtureTree.SelectedNode = Nothing
             Me.FixtureTree.Nodes.Clear()
             CreatedList.Clear()
             ClrReadOnlyFlag.Enabled = False

@@ -298,14 +298,12 @@ Partial Public Class PersWiz
 
 
     ''' <summary>
-    ''' Editing is cancelled by default and allowed again only for FixtureNode items whose data type
-    ''' name is listed. Nodes of any other kind always stay cancelled.
+    ''' Editing is allowed only for FixtureNode items whose data type name is listed. The others are
+    ''' cancelled once and never set back, because under Mono cancelling ends the edit for good.
     ''' </summary>
     Private Sub FixtureTree_BeforeLabelEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles FixtureTree.BeforeLabelEdit
 
         'Text editing is disabled for some items as yet to be sorted.
-
-        e.CancelEdit = True
 
         If TypeOf e.Node Is FixtureNode Then
 
@@ -335,6 +333,8 @@ Partial Public Class PersWiz
                     'Resolution (Undo/Redo) ability...
                     e.CancelEdit = True
             End Select
+        Else
+            e.CancelEdit = True
         End If
     End Sub
 

@@ -512,10 +512,10 @@ Partial Public Class PersWiz
                     Select Case Wizard.ShowDialog(Fixture)
                         Case Windows.Forms.DialogResult.OK
                             LoadFixtureTree()
-                        ' Abort closes the editor. Any other result except OK leaves no fixture
-                        ' loaded.
+                        ' Abort closes the editor once its Load has finished. Any other result
+                        ' except OK leaves no fixture loaded.
                         Case Windows.Forms.DialogResult.Abort
-                            Close()
+                            BeginInvoke(New MethodInvoker(AddressOf Close))
                         Case Else
                             Fixture = Nothing
                     End Select

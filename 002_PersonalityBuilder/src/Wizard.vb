@@ -146,9 +146,8 @@ Public Class Wizard
         Dim Itemmm As TemplateListItem = DirectCast(SelectedAttributesList.GetItemAt(10, e.Y), TemplateListItem)
         If Itemmm IsNot Nothing Then
             Dim SubItem As ListViewItem.ListViewSubItem = Itemmm.GetSubItemAt(e.X, e.Y)
-            ' The first subitem's bounds span the whole row, so this skips clicks on the name
-            ' column and toggles only on the 16-bit cell.
-            If SubItem IsNot Nothing AndAlso Not SubItem.Bounds = Itemmm.Bounds Then
+            ' Only the second subitem, the 16-bit cell, toggles; clicks on the name column do not.
+            If SubItem IsNot Nothing AndAlso Itemmm.SubItems.IndexOf(SubItem) = 1 Then
                 Itemmm.Data.MaxResolution = IIf(Itemmm.Data.MaxResolution = ResolutionValues.Bits8, ResolutionValues.Bits16, ResolutionValues.Bits8)
                 ' DrawSubItem draws the cell from MaxResolution, not from this text.
                 SubItem.Text = String.Empty

@@ -254,6 +254,22 @@ Public Class AutoPaletteTests
     End Sub
 
     <Fact>
+    Public Sub TheSwatchesFolderBesideTheProgramShowsItsTilesAtTheFirstStart()
+        Dim Folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Swatches")
+        Directory.CreateDirectory(Folder)
+        For Each Name In {"Red.png", "Blue.png"}
+            SwatchFolder().GetFiles()(0).CopyTo(Path.Combine(Folder, Name))
+        Next
+        Dim Wiz = OpenPersWiz()
+        Try
+            Assert.Equal(2, Wiz.SwatchEditor.Items.Count)
+        Finally
+            Wiz.Dispose()
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ATemplateGroupWithNoPalettesIsNotAdded()
         Dim Wiz = OpenPersWiz()
         Try

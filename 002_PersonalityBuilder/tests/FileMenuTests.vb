@@ -109,6 +109,52 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub AFileOpensAgainAfterClose()
+        Dim Spot = Path.Combine(NewFolder(), "Spot.d4")
+        Dim Wiz = OpenPersWiz()
+        Try
+            Current(Wiz).FileName = Spot
+            CallPrivate(Wiz, "Save")
+            Wiz.FixtureTree.SelectedNode = Wiz.FixtureTree.Nodes(0).Nodes(1)
+            Wiz.FileCloseMnu.PerformClick()
+
+            Assert.True(CallPrivate(Wiz, "LoadFile", New FileInfo(Spot)))
+
+            Assert.Equal(Spot, Current(Wiz).FileName)
+            Assert.Equal(7, Wiz.FixtureTree.Nodes(0).Nodes.Count)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheStartUpWizardsExitClosesTheProgram()
+        Dim Home = NewFolder()
+        Dim Wiz = OpenPersWiz(Home)
+        PersonalityHelper.StartupType = PersonalityHelper.StartupTypes.Wizard
+        Wiz.FileExitMnu.PerformClick()
+        ' The wizard and the save question are modal: a timer ticks inside their loops, presses
+        ' the wizard's Exit and answers No.
+        Dim Closer As New Timer With {.Interval = 100}
+        AddHandler Closer.Tick, Sub()
+                                    Application.OpenForms.OfType(Of Wizard).FirstOrDefault()?.Exit_Button.PerformClick()
+                                    For Each Question In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Text.EndsWith("File Modified")).ToArray()
+                                        Question.Controls.OfType(Of Button).First(Function(B) B.Text = "No").PerformClick()
+                                    Next
+                                End Sub
+        Try
+            Closer.Start()
+            Wiz = OpenPersWiz(Home)
+
+            Assert.True(Wiz.IsDisposed)
+        Finally
+            Closer.Dispose()
+            Wiz.Dispose()
+            PersonalityHelper.StartupType = PersonalityHelper.StartupTypes.Template
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheTitleFollowsNameChangesAndSaving()
         Dim Wiz = OpenPersWiz()
         Try

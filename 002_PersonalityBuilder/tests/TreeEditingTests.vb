@@ -197,6 +197,21 @@ Public Class TreeEditingTests
     End Sub
 
     <Fact>
+    Public Sub AnEditBeginsOnAnAttributeButNotOnALockedNode()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Dimmer = AddAttribute(Wiz, "Dimmer")
+            NodeOf(TheFixture(Wiz).Manual).BeginEdit()
+            Assert.False(Wiz.FixtureTree.Controls.OfType(Of TextBox)().Single().Visible)
+
+            NodeOf(Dimmer).BeginEdit()
+            Assert.True(Wiz.FixtureTree.Controls.OfType(Of TextBox)().Single().Visible)
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheFixturesManufacturerOffersTheMakersOfTheList()
         Dim Wiz = OpenPersWiz()
         Try

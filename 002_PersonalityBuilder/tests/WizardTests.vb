@@ -54,6 +54,22 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub AClickOnTheNameLeavesItsResolutionAndName()
+        Dim Fix As New Fixture
+        Dim W = OpenWizard(Fix)
+        Try
+            AddAttributes(W, "Dimmer", "Pan")
+            Dim Cell = W.SelectedAttributesList.Items(0).SubItems(0).Bounds
+            CallPrivate(W, "SelectedAttributesList_MouseUp", W.SelectedAttributesList, New MouseEventArgs(MouseButtons.Left, 1, Cell.X + 5, Cell.Y + 2, 0))
+
+            Assert.Equal(ResolutionValues.Bits8, Fix.Attributes(0).MaxResolution)
+            Assert.Equal("Dimmer", W.SelectedAttributesList.Items(0).Text)
+        Finally
+            W.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MovesAndRemovesKeepTheFixtureInTheListsOrderAndDropTheTabs()
         Dim Fix As New Fixture
         Dim W = OpenWizard(Fix)

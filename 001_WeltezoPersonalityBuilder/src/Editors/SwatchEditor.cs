@@ -41,7 +41,8 @@ namespace Weltezo.Personality.Builder.Editors
 			{
 				if (swatchFolder!= value)
 				{
-					swatchFolder = value;
+					// A fresh DirectoryInfo: under Mono one read from the form's resources reports Exists false.
+					swatchFolder = value == null ? null : new DirectoryInfo(value.FullName);
 					InitialiseSwatches();
 				}
 			}
