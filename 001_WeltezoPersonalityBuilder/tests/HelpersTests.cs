@@ -1,4 +1,6 @@
+using System.Collections.Generic;
 using System.ComponentModel;
+using System.Windows.Forms;
 using Weltezo.Personality.Builder.Extensions;
 using Weltezo.Personality.Builder.Helpers;
 using Xunit;
@@ -23,6 +25,26 @@ namespace Weltezo.Personality.Builder.Tests
             ((IBindingList)wrapper).ApplySort(TypeDescriptor.GetProperties(typeof(Row))["Name"], ListSortDirection.Ascending);
 
             Assert.Equal(new[] { "Beam", "Ch1", "Ch9", "Ch10" }, System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Select(wrapper, r => r.Name)));
+        }
+
+        [Fact]
+        public void ParentRemovalFollowsTheDefaultOrder()
+        {
+            var parent = new BindingList<Row> { new Row { Name = "b" }, new Row { Name = "a" } };
+            var wrapper = new SortableBindingListWrapper<Row>(parent, Comparer<Row>.Create((x, y) => string.CompareOrdinal(x.Name, y.Name)));
+
+            parent.RemoveAt(0);
+
+            Assert.Equal("a", Assert.Single(wrapper).Name);
+        }
+
+        [Fact]
+        public void GetFirstReturnsTheListsFirstElement()
+        {
+            var data = new DataObject(typeof(List<object>).FullName, new List<object> { "first" });
+
+            Assert.True(DragDropHelper.TryGetDragData<List<object>>(data, out var first, true));
+            Assert.Equal<object>("first", first);
         }
 
         [Fact]

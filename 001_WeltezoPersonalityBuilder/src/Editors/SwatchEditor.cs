@@ -66,8 +66,10 @@ namespace Weltezo.Personality.Builder.Editors
 					item.Data = new SwatchResourceBinding { File = file.FullName };
 					item.AuthorisedNodes = "#Function";
 					item.Type = "Swatch";
-					// Brown pixels in the image become transparent in the tile.
-					item.ImageIndex = swatchImageList.Images.Add(new Bitmap(file.FullName), Color.Brown);
+					// Brown pixels in the image become transparent in the tile. The list keeps a copy,
+					// so the bitmap read from the file is disposed and the file is not held open.
+					using (var image = new Bitmap(file.FullName))
+						item.ImageIndex = swatchImageList.Images.Add(new Bitmap(image), Color.Brown);
 					swatchList.Items.Add(item);
 				}
 			}
@@ -107,9 +109,9 @@ namespace Weltezo.Personality.Builder.Editors
 					mapping[swatch] = new List<Function>();
 					if (fileName.Length > 2)
 					{
-						string attributeSearch = fileName[0].Replace(" ", string.Empty);
-						string functionSearch = fileName[1].Replace(" ", string.Empty);
-						// Both parts are regex patterns matched anywhere in the space-stripped
+						string attributeSearch = Regex.Escape(fileName[0].Replace(" ", string.Empty));
+						string functionSearch = Regex.Escape(fileName[1].Replace(" ", string.Empty));
+						// Both parts are matched as plain text anywhere in the space-stripped
 						// names, so "Red" also matches "DarkRed".
 						foreach (Attribute attribute in from attribute in Personality.Attributes
 														where Regex.IsMatch(attribute.Name.Replace(" ", string.Empty), attributeSearch)

@@ -324,28 +324,28 @@ namespace Weltezo.Personality.Builder.Helpers
             try
             {
                 x = 0;
-                for (y = 0; y <= Icon.Width - 1; y++)
+                for (y = 0; y <= Icon.Height - 1; y++)
                 {
                     Icon.SetPixel(x, y, Left);
                     Icon.SetPixel(x + 1, y, Left);
                 }
                 // Do the extra pixel to give it the 3D Border
-                x = Icon.Height - 1;
-                for (y = 1; y <= Icon.Width - 1; y++)
+                x = Icon.Width - 1;
+                for (y = 1; y <= Icon.Height - 1; y++)
                 {
                     Icon.SetPixel(x, y, Right);
                     Icon.SetPixel(x - 1, y, Right);
                 }
                 // Draw top
                 y = 0;
-                for (x = 0; x <= Icon.Height - 1; x++)
+                for (x = 0; x <= Icon.Width - 1; x++)
                 {
                     Icon.SetPixel(x, y, Top);
                     Icon.SetPixel(x, y + 1, Top);
                 }
                 // Do the extra pixel to give it the 3D Border
-                y = Icon.Width - 1;
-                for (x = 0; x <= Icon.Height - 1; x++)
+                y = Icon.Height - 1;
+                for (x = 0; x <= Icon.Width - 1; x++)
                 {
                     Icon.SetPixel(x, y, Bottom);
                     Icon.SetPixel(x, y - 1, Bottom);

@@ -19,10 +19,10 @@ namespace Weltezo.Personality.Builder.Helpers
         /// <summary>
         /// Reads a payload stored under the full name of TData and returns it only when its runtime
         /// type is exactly TData; a subclass or a different type under that name fails. With
-        /// getFirst and a list payload, the first element is returned instead, and an empty list
-        /// fails.
+        /// getFirst and a list payload, the list's first element is returned instead, and an empty
+        /// list fails.
         /// </summary>
-        public static bool TryGetDragData<TData>(IDataObject data, out TData result, bool getFirst = false) where TData : class
+        public static bool TryGetDragData<TData>(IDataObject data, out object result, bool getFirst = false) where TData : class
         {
             Type desired = typeof(TData);
 
@@ -45,13 +45,13 @@ namespace Weltezo.Personality.Builder.Helpers
                         // the failure result.
                         if (resultList.Count > 0)
                         {
-                            result = (TData)resultList[0];
+                            result = resultList[0];
                             return result != null;
                         }
                     }
                     else
                     {
-                        result = (TData)resultTest;
+                        result = resultTest;
                         return true;
                     }
                 }
@@ -234,10 +234,10 @@ namespace Weltezo.Personality.Builder.Helpers
                 return ProcessFileDrop(e, target);
             }
 
-            ListView.SelectedListViewItemCollection selected;
-            if (DragDropHelper.TryGetDragData(e.Data, out selected))
+            object selected;
+            if (DragDropHelper.TryGetDragData<ListView.SelectedListViewItemCollection>(e.Data, out selected))
             {
-                foreach (var item in selected)
+                foreach (var item in (ListView.SelectedListViewItemCollection)selected)
                 {
                     // A selected item that is not a TemplateListItem throws here; items whose Data
                     // is not a swatch binding are skipped.
@@ -289,8 +289,8 @@ namespace Weltezo.Personality.Builder.Helpers
 
         /// <summary>
         /// Fetches one entry of a clipboard format through COM, asking for an HGLOBAL, stream or
-        /// storage medium. Returns null when a storage medium comes back. The COM GetData call
-        /// throws if the format or index is unavailable.
+        /// storage medium. Returns null when a storage medium comes back, after releasing it. The
+        /// COM GetData call throws if the format or index is unavailable.
         /// </summary>
         public static MemoryStream GetStreamData(IDataObject data, string format, int index)
         {
@@ -348,6 +348,11 @@ namespace Weltezo.Personality.Builder.Helpers
                     {
                         Marshal.ReleaseComObject(stream);
                     }
+
+                case TYMED.TYMED_ISTORAGE:
+                    // The storage is not read, so the pointer received in the medium is released.
+                    Marshal.Release(stgmedium.unionmember);
+                    break;
             }
 
             return null;

@@ -8,8 +8,8 @@ namespace Weltezo.Personality.Builder.Helpers
 {
     /// <summary>
     /// A copy of a parent binding list, optionally pre-ordered by defaultSort, that can be sorted
-    /// by property without changing the parent. Parent adds, removes and moves are copied by index,
-    /// so indexes stay aligned only while no sort has been applied.
+    /// by property without changing the parent. Parent adds, removes and moves are copied by index
+    /// while the copy keeps the parent's order; an ordered copy is rebuilt instead.
     /// </summary>
     public class SortableBindingListWrapper<T> : BindingList<T>
     {
@@ -29,6 +29,10 @@ namespace Weltezo.Personality.Builder.Helpers
 
         void parent_ListChanged(object sender, ListChangedEventArgs e)
         {
+            // An ordered copy's indexes are not the parent's, so a structural change rebuilds it.
+            if ((defaultSort != null || isSortedValue) && (e.ListChangedType == ListChangedType.ItemAdded || e.ListChangedType == ListChangedType.ItemDeleted || e.ListChangedType == ListChangedType.ItemMoved))
+                e = new ListChangedEventArgs(ListChangedType.Reset, -1);
+
             switch (e.ListChangedType)
             {
                 case ListChangedType.ItemAdded:
@@ -46,7 +50,11 @@ namespace Weltezo.Personality.Builder.Helpers
                     break;
                 case ListChangedType.Reset:
                     this.RecreateList();
-                    this.OnListChanged(e);
+                    // A column sort the user applied is applied again to the rebuilt copy.
+                    if (this.isSortedValue)
+                        this.ApplySortCore(this.sortPropertyValue, this.sortDirectionValue);
+                    else
+                        this.OnListChanged(e);
                     break;
                 // Item edits are not forwarded, so bound views do not re-sort or refresh on edits.
                 case ListChangedType.ItemChanged:
