@@ -316,12 +316,15 @@ Public Class FuncChooseDlg
     End Sub
 
     Private Sub lv_Values_AfterLabelEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles lv_Values.AfterLabelEdit
-        ' Only a level-1 node whose Tag is still a bare XmlNode has its edits written. A mapping
-        ' whose Tag holds a Function is left unchanged.
-        If tv_FuncList.SelectedNode Is Nothing OrElse (tv_FuncList.SelectedNode.Level <> 1 Or Not TypeOf tv_FuncList.SelectedNode.Tag Is XmlNode Or lv_Values.SelectedItems.Count = 0) Then Exit Sub
+        ' Only a level-1 node has its edits written, to its XmlNode or to the Map element that its
+        ' Function holds, as AfterSelect shows them.
+        If tv_FuncList.SelectedNode Is Nothing OrElse (tv_FuncList.SelectedNode.Level <> 1 Or lv_Values.SelectedItems.Count = 0) Then Exit Sub
         ' Label is Nothing when an edit ends without a change.
         If e.Label Is Nothing Then Exit Sub
-        With DirectCast(tv_FuncList.SelectedNode.Tag, XmlNode)
+        Dim Func As Object = tv_FuncList.SelectedNode.Tag
+        If TypeOf Func Is [Function] Then Func = Func.Tag
+        If Not TypeOf Func Is XmlNode Then Exit Sub
+        With DirectCast(Func, XmlNode)
             .Attributes(lv_Values.SelectedItems(0).Name).Value = e.Label
         End With
     End Sub

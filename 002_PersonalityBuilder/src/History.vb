@@ -42,54 +42,60 @@ Public Class HistoryCompiler
 
         Dim HTMLFile As StreamWriter = New StreamWriter(New FileStream(SaveInfo.FullName, FileMode.Create))
 
-        WriteHtmHeader(HTMLFile)
+        Try
+            WriteHtmHeader(HTMLFile)
 
-        Dim Todo As Integer = SearchDir.GetFiles("*.d4").Length
-        ProgressBar.Maximum = Todo
-        ProgressBar.Minimum = 0
-        ProgressBar.Value = 0
-        StatusLbl.Text = "Processing..."
+            Dim Todo As Integer = SearchDir.GetFiles("*.d4").Length
+            ProgressBar.Maximum = Todo
+            ProgressBar.Minimum = 0
+            ProgressBar.Value = 0
+            StatusLbl.Text = "Processing..."
 
-        For Each D4File As FileInfo In SearchDir.GetFiles("*.d4")
-            StatusLbl.Text = D4File.Name
-            ' Set before Load so that a load error raised during it names the right file.
-            FileName = D4File.Name
-            ' The loop runs on the UI thread, so without this repaint the status label would
-            ' not update until the run ends.
-            Me.Refresh()
-            CurrentFixture = New Fixture
-            CurrentFixture.Name = "Temp"
-            Try
-                CurrentFixture.Load(D4File.FullName)
-            Catch ex As Exception
-                Convert_LoadError("Load", ex.Message)
-            End Try
-            For Each HistoryEntry As History In CurrentFixture.History
-                ' Keeps entries dated after StartDate minus one day and up to EndDate, with
-                ' both pickers' time of day included. For example, a start of 10 Mar 14:00
-                ' gives a lower bound of 9 Mar 14:00, so an entry dated 10 Mar (midnight)
-                ' still counts. The entry text is a dd-MM-yy date.
-                Dim EntryDate As Date = Date.ParseExact(HistoryEntry.Date, "dd-MM-yy", Globalization.CultureInfo.InvariantCulture)
-                If EntryDate > DateAdd(DateInterval.Day, -1, StartDate.Value) And EntryDate <= EndDate.Value Then
-                    HTMLFile.WriteLine("<tr>")
-                    HTMLFile.WriteLine("<td>" + CurrentFixture.Company + "</td>")
-                    HTMLFile.WriteLine("<td>" + CurrentFixture.Name + "</td>")
-                    HTMLFile.WriteLine("<td>" + D4File.Name + "</td>")
-                    HTMLFile.WriteLine("<td>" + HistoryEntry.Date + "</td>")
-                    HTMLFile.WriteLine("<td>" + HistoryEntry.Comment + "</td>")
-                    HTMLFile.WriteLine("</tr>")
-                End If
+            For Each D4File As FileInfo In SearchDir.GetFiles("*.d4")
+                StatusLbl.Text = D4File.Name
+                ' Set before Load so that a load error raised during it names the right file.
+                FileName = D4File.Name
+                ' The loop runs on the UI thread, so without this repaint the status label would
+                ' not update until the run ends.
+                Me.Refresh()
+                CurrentFixture = New Fixture
+                CurrentFixture.Name = "Temp"
+                Try
+                    ' What the file could not hold is logged as well as a file that can not be read.
+                    For Each Result In CurrentFixture.Load(D4File.FullName)
+                        Convert_LoadError("Load", Result.Message)
+                    Next
+                Catch ex As Exception
+                    Convert_LoadError("Load", ex.Message)
+                End Try
+                For Each HistoryEntry As History In CurrentFixture.History
+                    ' Keeps entries dated after StartDate minus one day and up to EndDate, with
+                    ' both pickers' time of day included. For example, a start of 10 Mar 14:00
+                    ' gives a lower bound of 9 Mar 14:00, so an entry dated 10 Mar (midnight)
+                    ' still counts. The entry text is a dd-MM-yy date.
+                    Dim EntryDate As Date = Date.ParseExact(HistoryEntry.Date, "dd-MM-yy", Globalization.CultureInfo.InvariantCulture)
+                    If EntryDate > DateAdd(DateInterval.Day, -1, StartDate.Value) And EntryDate <= EndDate.Value Then
+                        HTMLFile.WriteLine("<tr>")
+                        HTMLFile.WriteLine("<td>" + CurrentFixture.Company + "</td>")
+                        HTMLFile.WriteLine("<td>" + CurrentFixture.Name + "</td>")
+                        HTMLFile.WriteLine("<td>" + D4File.Name + "</td>")
+                        HTMLFile.WriteLine("<td>" + HistoryEntry.Date + "</td>")
+                        HTMLFile.WriteLine("<td>" + HistoryEntry.Comment + "</td>")
+                        HTMLFile.WriteLine("</tr>")
+                    End If
+                Next
+
+                Todo -= 1
+                ProgressBar.Value = ProgressBar.Maximum - Todo
+
             Next
 
-            Todo -= 1
-            ProgressBar.Value = ProgressBar.Maximum - Todo
+            WriteHtmFooter(HTMLFile)
 
-        Next
-
-        WriteHtmFooter(HTMLFile)
-
-        HTMLFile.Close()
-        LogFile.Close()
+        Finally
+            HTMLFile.Close()
+            LogFile.Close()
+        End Try
 
         StatusLbl.Text = "Finished"
 

@@ -30,9 +30,9 @@ Public Class ManufacturerList : Inherits StringConverter
     Public Overrides Function GetStandardValues(ByVal context As System.ComponentModel.ITypeDescriptorContext) As TypeConverter.StandardValuesCollection
         Dim MfrList As List(Of String) = New List(Of String)
         ' Add Weltezo ones first
-        Manufacturers.Where(Function(w) Not w.AvoManufacturer Is String.Empty).ToList().ForEach(Sub(x As Manufacturer) MfrList.Add(x.AvoManufacturer))
+        Manufacturers.Where(Function(w) Not String.IsNullOrEmpty(w.AvoManufacturer)).ToList().ForEach(Sub(x As Manufacturer) MfrList.Add(x.AvoManufacturer))
         ' add the ESTA only ones
-        Manufacturers.Where(Function(w) w.AvoManufacturer Is String.Empty).ToList().ForEach(Sub(x As Manufacturer) MfrList.Add(x.EstaManufacturer))
+        Manufacturers.Where(Function(w) String.IsNullOrEmpty(w.AvoManufacturer)).ToList().ForEach(Sub(x As Manufacturer) MfrList.Add(x.EstaManufacturer))
         ' Sort the list
         MfrList.Sort()
         ' Return the manufacturer list
@@ -45,7 +45,7 @@ Public Class ManufacturerList : Inherits StringConverter
     ''' </summary>
     Default Public ReadOnly Property Item(ByVal Index As Integer) As String
         Get
-            If Manufacturers(Index).AvoManufacturer IsNot "" Then
+            If Not String.IsNullOrEmpty(Manufacturers(Index).AvoManufacturer) Then
                 Return Manufacturers(Index).AvoManufacturer
             Else : Return Manufacturers(Index).EstaManufacturer
             End If

@@ -288,7 +288,7 @@ Finished:
                 Attrs = Fixture.Attributes.FindByName("Gobo").Where(Function(attr) Not attr.Name.Contains("Func") AndAlso Not attr.Name.Contains("Rot") AndAlso Not attr.Name.Contains("Macro") AndAlso Not attr.Name.Contains("Speed") AndAlso Not attr.Name.Contains("Mode") AndAlso Not attr.Name.Contains("Shake")).ToList()
 
                 ' For each wheel, Item1 holds the functions to turn into palettes, Item2 its
-                ' rotation function, and Item3 its Open function.
+                ' rotation function, and Item3 its Open function: Item1's, else the wheel's.
                 Dim GoboPalettes = New Dictionary(Of Weltezo.Personality.Attribute, Tuple(Of IEnumerable(Of Weltezo.Personality.Function), Weltezo.Personality.Function, Weltezo.Personality.Function))
 
                 For Each Attr In Attrs
@@ -336,7 +336,7 @@ Finished:
                         Else
                             GoboFunctions = Cond.ToList()
                         End If
-                        GoboPalettes(Attr) = New Tuple(Of IEnumerable(Of Weltezo.Personality.Function), Weltezo.Personality.Function, Weltezo.Personality.Function)(GoboFunctions, RotFunc, GoboFunctions.ItemByName("Open", True))
+                        GoboPalettes(Attr) = New Tuple(Of IEnumerable(Of Weltezo.Personality.Function), Weltezo.Personality.Function, Weltezo.Personality.Function)(GoboFunctions, RotFunc, If(GoboFunctions.ItemByName("Open", True), Attr.Functions.ItemByName("Open", True)))
 
                     End If
                 Next

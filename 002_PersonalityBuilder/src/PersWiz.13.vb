@@ -312,7 +312,7 @@ Partial Public Class PersWiz
 
             ' The match is on the short type name without its namespace.
             Select Case ThisNode.Data.GetType.Name
-                Case "Weltezo.Personality.Fixture"
+                Case "Fixture"
                     e.CancelEdit = False
                 Case "Condition"
                     e.CancelEdit = False
@@ -329,7 +329,7 @@ Partial Public Class PersWiz
                 Case "ModeCell"
                     e.CancelEdit = False
                 Case Else
-                    'Text editing is disabled for now on the base node and all other items pending 
+                    'Text editing is disabled for now on all other items pending 
                     'Resolution (Undo/Redo) ability...
                     e.CancelEdit = True
             End Select

@@ -177,69 +177,70 @@ Partial Public Class PersWiz
 		Directory.CreateDirectory(Path.GetDirectoryName(AppDataConfigFilePath))
 		' Every save overwrites the whole file, so all settings are written each time, including
 		' empty ones.
-		Dim xTextWrite As XmlTextWriter = New XmlTextWriter(AppDataConfigFilePath, System.Text.Encoding.GetEncoding("iso-8859-1"))
-		With xTextWrite
-			.Namespaces = False
-			.Formatting = Formatting.Indented
-			.WriteStartDocument()
+		Using xTextWrite As XmlTextWriter = New XmlTextWriter(AppDataConfigFilePath, System.Text.Encoding.GetEncoding("iso-8859-1"))
+			With xTextWrite
+				.Namespaces = False
+				.Formatting = Formatting.Indented
+				.WriteStartDocument()
 
-			' Save Microsoft Source Safe Settings
-			.WriteStartElement("Configuration")
+				' Save Microsoft Source Safe Settings
+				.WriteStartElement("Configuration")
 
-			.WriteStartElement("SourceSafe")
-			' The Boolean is written as "True" or "False", which CBool reads back in LoadConfig.
-			.WriteAttributeString("Disabled", _SourceControlDisable)
+				.WriteStartElement("SourceSafe")
+				' The Boolean is written as "True" or "False", which CBool reads back in LoadConfig.
+				.WriteAttributeString("Disabled", _SourceControlDisable)
 
-			.WriteStartElement("Database")
-			.WriteAttributeString("Name", _SourceControlDatabase)
-			.WriteAttributeString("User", _SourceControlUserName)
-			.WriteAttributeString("Password", _SourceControlPassword)
-			.WriteEndElement()
-
-			.WriteStartElement("Project")
-			.WriteAttributeString("Name", _SourceControlProjectName)
-			.WriteAttributeString("LocalPath", _SourceControlLocalDirectory)
-			.WriteEndElement()
-			.WriteEndElement()
-
-			' Set Display Values for Gui - DMX Values and any additional settings
-			.WriteStartElement("DisplaySettings")
-			.WriteStartElement("Values")
-			' Enums are stored as integers and cast back from CInt when loaded.
-			.WriteAttributeString("DMXValues", CInt(PersonalityHelper.DMXInputType))
-			' SwatchFolder must be set before saving, because LoadConfig sets it only when the
-			' attribute exists.
-			.WriteAttributeString("LastSwatchFolder", SwatchEditor.SwatchFolder.FullName)
-			.WriteEndElement()
-			.WriteEndElement()
-
-			' Save recent files
-			.WriteStartElement("RecentFiles")
-			For Each RecentFile As FileInfo In RecentFiles
-				.WriteStartElement("File")
-				.WriteAttributeString("Path", RecentFile.FullName)
+				.WriteStartElement("Database")
+				.WriteAttributeString("Name", _SourceControlDatabase)
+				.WriteAttributeString("User", _SourceControlUserName)
+				.WriteAttributeString("Password", _SourceControlPassword)
 				.WriteEndElement()
-			Next
-			.WriteEndElement()
 
-			.WriteStartElement("Startup")
-			.WriteAttributeString("Load", CInt(PersonalityHelper.StartupType))
-			.WriteEndElement()
+				.WriteStartElement("Project")
+				.WriteAttributeString("Name", _SourceControlProjectName)
+				.WriteAttributeString("LocalPath", _SourceControlLocalDirectory)
+				.WriteEndElement()
+				.WriteEndElement()
 
-			.WriteStartElement("LoadSave")
-			.WriteAttributeString("SaveWheelMapping", PersonalityHelper.SaveWheelMapping)
-			.WriteEndElement()
+				' Set Display Values for Gui - DMX Values and any additional settings
+				.WriteStartElement("DisplaySettings")
+				.WriteStartElement("Values")
+				' Enums are stored as integers and cast back from CInt when loaded.
+				.WriteAttributeString("DMXValues", CInt(PersonalityHelper.DMXInputType))
+				' SwatchFolder must be set before saving, because LoadConfig sets it only when the
+				' attribute exists.
+				.WriteAttributeString("LastSwatchFolder", SwatchEditor.SwatchFolder.FullName)
+				.WriteEndElement()
+				.WriteEndElement()
 
-			.WriteStartElement("Debug")
-			.WriteAttributeString("Application", PersonalityHelper.DebugApplication)
-			.WriteEndElement()
+				' Save recent files
+				.WriteStartElement("RecentFiles")
+				For Each RecentFile As FileInfo In RecentFiles
+					.WriteStartElement("File")
+					.WriteAttributeString("Path", RecentFile.FullName)
+					.WriteEndElement()
+				Next
+				.WriteEndElement()
+
+				.WriteStartElement("Startup")
+				.WriteAttributeString("Load", CInt(PersonalityHelper.StartupType))
+				.WriteEndElement()
+
+				.WriteStartElement("LoadSave")
+				.WriteAttributeString("SaveWheelMapping", PersonalityHelper.SaveWheelMapping)
+				.WriteEndElement()
+
+				.WriteStartElement("Debug")
+				.WriteAttributeString("Application", PersonalityHelper.DebugApplication)
+				.WriteEndElement()
 
 
-			' WriteEndDocument also closes the Configuration element, which has no explicit
-			' WriteEndElement.
-			.WriteEndDocument()
-			.Close()
-		End With
+				' WriteEndDocument also closes the Configuration element, which has no explicit
+				' WriteEndElement.
+				.WriteEndDocument()
+				.Close()
+			End With
+		End Using
 	End Sub
 
 	Private Sub StartSourceControl(FileName As String)

@@ -536,6 +536,7 @@ Partial Public Class PersWiz
 
         Try
             Dim R20Serializer As New R20Cls
+            Dim PreviousFixture As Fixture = Fixture, PreviousMapping As PearlMappingCls = PearlMapping
 
             ' Refresh fixture mapping
             PearlMapping = Nothing
@@ -574,9 +575,8 @@ Partial Public Class PersWiz
 
                     Fixture = New Fixture
                     Fixture.Name = "Fixture 1"
-                    ' A parse failure here is only logged and leaves Fixture as Nothing. The
-                    ' function then returns False without showing the error box used by the outer
-                    ' handler.
+                    ' A parse failure here gives back the fixture and map that were open and goes
+                    ' on to the outer handler's error box.
                     Try
                         Dim ParseResults As ParseResults = Fixture.Load(FileName.FullName)
 
@@ -596,8 +596,9 @@ Partial Public Class PersWiz
 
                         Application.DoEvents()
                     Catch ex As Exception
-                        ExceptionManager.LogException(ex, TraceEventType.Error)
-                        Fixture = Nothing
+                        Fixture = PreviousFixture
+                        PearlMapping = PreviousMapping
+                        Throw
                     End Try
 
             End Select
@@ -683,17 +684,23 @@ Partial Public Class PersWiz
         RegistryIconPath = ""
 
         ' Writes the program's type key with the description, then links the extension to it, then
-        ' sets the open command with %1 for the file. Writing under HKEY_CLASSES_ROOT throws if
-        ' the process has no write access there.
-        Registry.ClassesRoot.CreateSubKey(RegistryKey).SetValue("", RegistryCommand)
+        ' sets the open command, program and %1 each quoted, as the key's default value. Writing
+        ' under HKEY_CLASSES_ROOT throws if the process has no write access there.
+        Using Key = Registry.ClassesRoot.CreateSubKey(RegistryKey)
+            Key.SetValue("", RegistryCommand)
+        End Using
 
         RegistryKey = "." & Extension
         RegistryCommand = Application.ProductName
-        Registry.ClassesRoot.CreateSubKey(RegistryKey).SetValue("", RegistryCommand)
+        Using Key = Registry.ClassesRoot.CreateSubKey(RegistryKey)
+            Key.SetValue("", RegistryCommand)
+        End Using
 
         RegistryKey = Application.ProductName
-        RegistryCommand = Application.ExecutablePath & " %1"
-        Registry.ClassesRoot.CreateSubKey(Application.ProductName & "\\shell\\open\\command").SetValue(RegistryKey, RegistryCommand)
+        RegistryCommand = """" & Application.ExecutablePath & """ ""%1"""
+        Using Key = Registry.ClassesRoot.CreateSubKey(Application.ProductName & "\\shell\\open\\command")
+            Key.SetValue("", RegistryCommand)
+        End Using
 
     End Sub
 #End Region ' Load and Save

@@ -45,7 +45,7 @@ Partial Public Class PersWiz
             Next
             ' Every colour template adds its own image to the shared FixtureImages list, so the
             ' item refers to it by the returned index rather than by a key.
-            ColourFunctionTemplate.ImageIndex = Me.FixtureImages.Images.Add(ColourImage, Color.White)
+            ColourFunctionTemplate.ImageIndex = Me.FixtureImages.Images.Add(ColourImage, Color.Transparent)
         Else
             ColourFunctionTemplate.ImageKey = "Function"
         End If

@@ -49,37 +49,40 @@ Public Class R20Analyser
             FileList.Add(New StreamWriter(New FileStream(SaveDir.FullName & "\Wheel_" & n & ".txt", FileMode.Create)))
         Next
 
-        FileCount = R20Files(Search).Length
-        ProgressBar.Maximum = FileCount
-        ProgressBar.Minimum = 0
-        ProgressBar.Value = 0
-        StatusLbl.Text = "Processing..."
+        Try
+            FileCount = R20Files(Search).Length
+            ProgressBar.Maximum = FileCount
+            ProgressBar.Minimum = 0
+            ProgressBar.Value = 0
+            StatusLbl.Text = "Processing..."
 
-        For Each TheFile In R20Files(Search)
-            StatusLbl.Text = TheFile.Name
-            ' The loop runs on the UI thread, so the label and progress bar only repaint when
-            ' forced.
-            Me.Refresh()
-            NewFix.LoadR20(TheFile)
-            For Each NewAttribute In NewFix.Attributes
-                ' Each attribute maps to one of the 41 wheel files. For example, Bank 2, Wheel 1,
-                ' Page 2 gives (1*2) + 1 + (1*20) = 23, and Bank 1, Wheel 0, Page 1 gives 0.
-                Number = ((NewAttribute.Bank - 1) * 2) + NewAttribute.Wheel + ((NewAttribute.Page - 1) * 20)
-                ' Numbers outside 0..40 have no output file, so those attributes are dropped
-                ' without notice.
-                If Number <= 40 And Number >= 0 Then
-                    FileList(Number).WriteLine(NewAttribute.Name)
-                End If
+            For Each TheFile In R20Files(Search)
+                StatusLbl.Text = TheFile.Name
+                ' The loop runs on the UI thread, so the label and progress bar only repaint when
+                ' forced.
+                Me.Refresh()
+                NewFix.LoadR20(TheFile)
+                For Each NewAttribute In NewFix.Attributes
+                    ' Each attribute maps to one of the 41 wheel files. For example, Bank 2, Wheel 1,
+                    ' Page 2 gives (1*2) + 1 + (1*20) = 23, and Bank 1, Wheel 0, Page 1 gives 0.
+                    Number = ((NewAttribute.Bank - 1) * 2) + NewAttribute.Wheel + ((NewAttribute.Page - 1) * 20)
+                    ' Numbers outside 0..40 have no output file, so those attributes are dropped
+                    ' without notice.
+                    If Number <= 40 And Number >= 0 Then
+                        FileList(Number).WriteLine(NewAttribute.Name)
+                    End If
+                Next
+                FileCount -= 1
+                ' Value is Maximum minus the files still left, so it reaches Maximum after the last
+                ' file.
+                ProgressBar.Value = ProgressBar.Maximum - FileCount
             Next
-            FileCount -= 1
-            ' Value is Maximum minus the files still left, so it reaches Maximum after the last
-            ' file.
-            ProgressBar.Value = ProgressBar.Maximum - FileCount
-        Next
 
-        For n = 0 To 40
-            FileList(n).Close()
-        Next
+        Finally
+            For n = 0 To 40
+                FileList(n).Close()
+            Next
+        End Try
         StatusLbl.Text = "Finished"
 
     End Sub
@@ -109,27 +112,30 @@ Public Class R20Analyser
         ' open until the loop ends.
         LogFile = New StreamWriter(New FileStream(SaveDir.FullName & "\ErrorLog.txt", FileMode.Create))
 
-        FileCount = R20Files(Search).Length
-        ProgressBar.Maximum = FileCount
-        ProgressBar.Minimum = 0
-        ProgressBar.Value = 0
-        StatusLbl.Text = "Processing..."
+        Try
+            FileCount = R20Files(Search).Length
+            ProgressBar.Maximum = FileCount
+            ProgressBar.Minimum = 0
+            ProgressBar.Value = 0
+            StatusLbl.Text = "Processing..."
 
-        For Each TheFile In R20Files(Search)
-            StatusLbl.Text = TheFile.Name
-            Me.Refresh()
-            ' LoadError is raised while Convert.Load runs, so the name must be set first for the
-            ' log line to name this file.
-            FileName = TheFile.Name
-            Fix = Convert.Load(TheFile)
-            ' Only the extension is replaced, so "a.b.R20" is saved as "a.b.d4".
-            Fix.FileName = SaveDir.FullName & "\" & Path.GetFileNameWithoutExtension(TheFile.Name) & ".d4"
-            Fix.Save(True, False, True)
-            FileCount -= 1
-            ProgressBar.Value = ProgressBar.Maximum - FileCount
-        Next
+            For Each TheFile In R20Files(Search)
+                StatusLbl.Text = TheFile.Name
+                Me.Refresh()
+                ' LoadError is raised while Convert.Load runs, so the name must be set first for the
+                ' log line to name this file.
+                FileName = TheFile.Name
+                Fix = Convert.Load(TheFile)
+                ' Only the extension is replaced, so "a.b.R20" is saved as "a.b.d4".
+                Fix.FileName = SaveDir.FullName & "\" & Path.GetFileNameWithoutExtension(TheFile.Name) & ".d4"
+                Fix.Save(True, False, True)
+                FileCount -= 1
+                ProgressBar.Value = ProgressBar.Maximum - FileCount
+            Next
 
-        LogFile.Close()
+        Finally
+            LogFile.Close()
+        End Try
         StatusLbl.Text = "Finished"
     End Sub
 
@@ -147,11 +153,14 @@ Public Class R20Analyser
 
         AnalyseInfo.Add(New StreamWriter(New FileStream(SaveDir.FullName & "\Files.txt", FileMode.Create)))
 
-        ' The shared writer in slot 0 is passed down every level of the recursion, and numbering
-        ' starts from 0.
-        Me.WalkDirectory(Search, SaveDir, AnalyseInfo, True, "", 0)
+        Try
+            ' The shared writer in slot 0 is passed down every level of the recursion, and numbering
+            ' starts from 0.
+            Me.WalkDirectory(Search, SaveDir, AnalyseInfo, True, "", 0)
 
-        AnalyseInfo(0).Close()
+        Finally
+            AnalyseInfo(0).Close()
+        End Try
         StatusLbl.Text = "Finished"
 
     End Sub

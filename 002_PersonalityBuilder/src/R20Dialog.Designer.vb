@@ -86,7 +86,7 @@ Partial Class R20Dialog
         'FixNameTxt
         '
         Me.FixNameTxt.Location = New System.Drawing.Point(320, 8)
-        Me.FixNameTxt.MaxLength = 12
+        Me.FixNameTxt.MaxLength = 11
         Me.FixNameTxt.Name = "FixNameTxt"
         Me.FixNameTxt.Size = New System.Drawing.Size(128, 20)
         Me.FixNameTxt.TabIndex = 8

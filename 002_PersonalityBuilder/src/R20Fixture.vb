@@ -38,96 +38,97 @@ Friend Class R20Fixture
 
     ''' <summary>
     ''' Reads only when the file exists and its extension is ".r20" in any letter case; otherwise
-    ''' every field keeps its earlier value.
+    ''' every field keeps its earlier value and False is returned.
     ''' </summary>
     Public Function LoadR20() As Boolean
 
         If R20File.Exists And LCase(R20File.Extension) = ".r20" Then
 
-            Dim reader As New StreamReader(New FileStream(R20File.FullName, FileMode.Open))
-            Dim A As String = ""
+            Using reader As New StreamReader(New FileStream(R20File.FullName, FileMode.Open, FileAccess.Read))
+                Dim A As String = ""
 
-            'Search for Fixture Name
-            A = reader.ReadLine
-            ' The first line may already carry the name in its second enclosed piece; a later
-            ' DEVICE line replaces it.
-            Dim C() As String = Weltezo.Personality.PersonalityHelper.EnclosedString(A)
-            If Not C Is Nothing AndAlso C.Length > 1 Then _Name = C(1)
-
-            'Find top of file
-            Do Until Mid(A, 1, 1) <> " " Or Mid(A, 1, 1) <> ";" And A <> ""
+                'Search for Fixture Name
                 A = reader.ReadLine
-            Loop
+                ' The first line may already carry the name in its second enclosed piece; a later
+                ' DEVICE line replaces it.
+                Dim C() As String = Weltezo.Personality.PersonalityHelper.EnclosedString(A)
+                If Not C Is Nothing AndAlso C.Length > 1 Then _Name = C(1)
 
-            ' ReadLine gives Nothing at the end of the stream, which ends the loop.
-            Do While Not A Is Nothing
-                C = Weltezo.Personality.PersonalityHelper.EnclosedString(A)
+                'Find top of file
+                Do Until Mid(A, 1, 1) <> " " Or Mid(A, 1, 1) <> ";" And A <> ""
+                    A = reader.ReadLine
+                Loop
 
-                ' The command is the text before the first space and is matched case-sensitively,
-                ' so lower-case commands fall to Case Else.
-                Dim CommandName As String = A.Split(" ")(0)
-                Select Case CommandName
+                ' ReadLine gives Nothing at the end of the stream, which ends the loop.
+                Do While Not A Is Nothing
+                    C = Weltezo.Personality.PersonalityHelper.EnclosedString(A)
 
-                    Case "DEVICE"
-                        _Name = C(1)
-                        A = ""
+                    ' The command is the text before the first space and is matched case-sensitively,
+                    ' so lower-case commands fall to Case Else.
+                    Dim CommandName As String = A.Split(" ")(0)
+                    Select Case CommandName
 
-                    Case "TYPE"
-                        ' The third enclosed piece is converted implicitly, so non-numeric text
-                        ' throws an InvalidCastException here.
-                        _Channels = C(2)
-                        A = ""
+                        Case "DEVICE"
+                            _Name = C(1)
+                            A = ""
 
-                    Case "MIRROR"
-                        ' Only "1" and "2" are recognised; any other value, including an empty
-                        ' one, gives "Fixed".
-                        Select Case C(1)
-                            Case "1"
-                                _Type = "Mirror"
-                            Case "2"
-                                _Type = "Head"
-                            Case Else
-                                _Type = "Fixed"
-                        End Select
+                        Case "TYPE"
+                            ' The third enclosed piece is converted implicitly, so non-numeric text
+                            ' throws an InvalidCastException here.
+                            _Channels = C(2)
+                            A = ""
 
-                        ' Pan and tilt limits are read only when both are present. Val turns
-                        ' non-numeric text into 0.
-                        If C.Length >= 4 Then
-                            _PanMax = Val(C(2))
-                            _TiltMax = Val(C(3))
-                        End If
+                        Case "MIRROR"
+                            ' Only "1" and "2" are recognised; any other value, including an empty
+                            ' one, gives "Fixed".
+                            Select Case C(1)
+                                Case "1"
+                                    _Type = "Mirror"
+                                Case "2"
+                                    _Type = "Head"
+                                Case Else
+                                    _Type = "Fixed"
+                            End Select
 
-                        A = ""
+                            ' Pan and tilt limits are read only when both are present. Val turns
+                            ' non-numeric text into 0.
+                            If C.Length >= 4 Then
+                                _PanMax = Val(C(2))
+                                _TiltMax = Val(C(3))
+                            End If
 
-                    Case "DEVICEADDRESS"
-                        A = ""
+                            A = ""
 
-                    Case "DMX"
-                        'Start of the attribute table 
-                        _Attributes = New R20AttributeCollection(Me, reader)
-                        A = ""
+                        Case "DEVICEADDRESS"
+                            A = ""
+
+                        Case "DMX"
+                            'Start of the attribute table 
+                            _Attributes = New R20AttributeCollection(Me, reader)
+                            A = ""
 
 
-                    Case "MACRO"
-                        A = ""
+                        Case "MACRO"
+                            A = ""
 
-                    Case "PFTABLE"
-                        A = ""
+                        Case "PFTABLE"
+                            A = ""
 
-                    Case Else
-                        A = ""
+                        Case Else
+                            A = ""
 
-                End Select
+                    End Select
 
-                A = reader.ReadLine
+                    A = reader.ReadLine
 
-            Loop
+                Loop
 
-            reader.Close()
+            End Using
 
+            Return True
         End If
 
-        Return True
+        Return False
     End Function
 
     Public ReadOnly Property Attributes() As R20AttributeCollection
@@ -159,8 +160,9 @@ Friend Class R20AttributeCollection
 
         Dim A As String = R20Text.ReadLine
 
-        ' The table must end with a line that trims to "END". That line is consumed and not added.
-        Do While A.Trim <> "END"
+        ' The table ends with a line that trims to "END", which is consumed and not added, or with
+        ' the file.
+        Do While A IsNot Nothing AndAlso A.Trim <> "END"
 
             Dim Attr As New R20Attribute(_Parent, A)
             Me.Add(Attr)

@@ -36,8 +36,8 @@ Public Class RecentFilesCls
 
     Default Public ReadOnly Property Items(ByVal Index As Integer) As FileInfo
         Get
-            ' Indexes at or past Length give Nothing, not an exception.
-            If Index >= 0 And Index < _Length Then
+            ' Indexes at or past Count give Nothing, not an exception.
+            If Index >= 0 And Index < _Recent.Count Then
                 Return _Recent(Index)
             Else : Return Nothing
             End If

@@ -130,10 +130,11 @@ Public Class Wizard
 
     Private Sub SelectedAttributesList_DrawSubItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewSubItemEventArgs) Handles SelectedAttributesList.DrawSubItem
         If e.ColumnIndex = 1 Then
-            Dim fmt As New StringFormat(StringFormat.GenericDefault)
+            Using fmt As New StringFormat(StringFormat.GenericDefault), TextBrush As New SolidBrush(e.SubItem.ForeColor)
 
-            fmt.Alignment = StringAlignment.Center
-            e.Graphics.DrawString(IIf(DirectCast(e.Item, TemplateListItem).Data.MaxResolution = ResolutionValues.Bits16, "þ", "¨"), e.SubItem.Font, New SolidBrush(e.SubItem.ForeColor), e.Bounds, fmt)
+                fmt.Alignment = StringAlignment.Center
+                e.Graphics.DrawString(IIf(DirectCast(e.Item, TemplateListItem).Data.MaxResolution = ResolutionValues.Bits16, "þ", "¨"), e.SubItem.Font, TextBrush, e.Bounds, fmt)
+            End Using
         Else
             e.DrawDefault = True
         End If

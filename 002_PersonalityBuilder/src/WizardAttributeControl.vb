@@ -87,9 +87,8 @@ Public Class WizardAttributeControl
                         Next
                     Next
 
-                    ' White is passed as the mask colour, so any white pixels in the swatch are
-                    ' drawn transparent.
-                    Dim index As Integer = ColourImages.Images.Add(redImage, Color.White)
+                    ' No pixel matches the Transparent mask colour, so a white swatch stays white.
+                    Dim index As Integer = ColourImages.Images.Add(redImage, Color.Transparent)
                     NewItem.ImageIndex = index
 
                 End If

@@ -83,6 +83,40 @@ Public Class AutoPaletteTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Two gobo wheels, each under a rotation attribute. Wheel 2 holds its functions at Full
+    ''' rotation; wheel 1 holds its Open at any rotation and only "Gobo 1" at Full.
+    ''' </summary>
+    <Fact>
+    Public Sub AGoboPaletteSetsTheOtherWheelsToOpenThoughTheirRotationConditionHoldsNoOpen()
+        Dim Wiz = OpenPersWiz()
+        Try
+            Dim Fix = DirectCast(GetPrivate(Wiz, "Fixture"), Fixture)
+            Dim Wheels(1), Rotations(1) As Attribute
+            For N = 0 To 1
+                Rotations(N) = AddAttribute(Wiz, "Control", "Index")
+                Rotations(N).Name = "Gobo" & (N + 1) & "Rot"
+                Wheels(N) = AddAttribute(Wiz, "Gobo1", "Open", "Gobo " & (N + 1))
+                Wheels(N).Name = "Gobo" & (N + 1)
+            Next
+            For Each Spec In {Tuple.Create(0, Conditions.Level.Any, {0}), Tuple.Create(0, Conditions.Level.Full, {1}), Tuple.Create(1, Conditions.Level.Full, {0, 1})}
+                Dim Cond As New Conditions.Condition(Wheels(Spec.Item1)) With {.If = String.Format("'{0}'=={1}", Rotations(Spec.Item1).Id, Rotations(Spec.Item1).Functions(0).Id), .Value = Spec.Item2}
+                Wheels(Spec.Item1).Conditions.Add(Cond)
+                For Each F In Spec.Item3
+                    Cond.Add(Wheels(Spec.Item1).Functions(F))
+                Next
+            Next
+
+            Wiz.Picker.SelectedTab = Wiz.PalettesTab
+            Wiz.AutoPaletteBtn.PerformClick()
+
+            Dim Gobo2 = Fix.Palettes.Single(Function(G) G.Name = "Gobo").Single(Function(P) P.Name = "Gobo 2")
+            Assert.Contains(Wheels(0).Functions(0), Targets(Fix, {Gobo2}))
+        Finally
+            Wiz.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AutoPaletteOnAMixingFixtureAddsTheTemplateGroupsBoundToItsAttributes()
         Dim Wiz = OpenPersWiz()

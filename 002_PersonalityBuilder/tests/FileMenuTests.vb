@@ -128,6 +128,52 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub AFileThatIsNoPersonalityShowsTheErrorAndKeepsTheOpenFixture()
+        Dim Bad = Path.Combine(NewFolder(), "Bad.d4")
+        File.WriteAllText(Bad, "no personality")
+        Dim Wiz = OpenPersWiz()
+        Dim Before = Current(Wiz)
+        Dim Shown = False
+        ' The error box is modal: a timer ticks inside its loop and closes it.
+        Dim Closer As New Timer With {.Interval = 100}
+        AddHandler Closer.Tick, Sub()
+                                    For Each Box In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Text = "Personality Builder").ToArray()
+                                        Shown = True
+                                        Box.Close()
+                                    Next
+                                End Sub
+        Try
+            Closer.Start()
+            Assert.False(CallPrivate(Wiz, "LoadFile", New FileInfo(Bad)))
+
+            Assert.True(Shown)
+            Assert.Same(Before, Current(Wiz))
+            Assert.False(Wiz.FileLoadProgress.Visible)
+        Finally
+            Closer.Dispose()
+            Wiz.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RegisteringTheFileTypeOpensItWithTheQuotedProgramAndFile()
+        Dim Wiz = OpenPersWiz()
+        Dim TypeName As String = Nothing
+        Try
+            CallPrivate(Wiz, "RegisterFileType", "d4", "Diamond 4 Personality")
+
+            ' The shell goes from the extension to its type, then to the type's open command.
+            TypeName = Registry.ClassesRoot.OpenSubKey(".d4").GetValue("")
+            Dim Command = Registry.ClassesRoot.OpenSubKey(TypeName & "\shell\open\command")
+            Assert.Equal("""" & Application.ExecutablePath & """ ""%1""", Command.GetValue(""))
+        Finally
+            Wiz.Dispose()
+            If TypeName IsNot Nothing Then Registry.ClassesRoot.DeleteSubKeyTree(TypeName, False)
+            Registry.ClassesRoot.DeleteSubKeyTree(".d4", False)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheStartUpWizardsExitClosesTheProgram()
         Dim Home = NewFolder()
         Dim Wiz = OpenPersWiz(Home)

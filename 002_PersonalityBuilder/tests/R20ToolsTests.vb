@@ -131,12 +131,15 @@ Public Class R20ToolsTests
         File.WriteAllLines(Path.Combine(Search, "spot.r20"), SpotR20("SPOT"))
 
         Dim Analyser As New R20Analyser
+        ' Another program reading the file does not stop it being read.
+        Dim Reader As New FileStream(Path.Combine(Search, "spot.r20"), FileMode.Open, FileAccess.Read, FileShare.Read)
         Try
             Analyser.Show()
             Analyser.SearchTxt.Text = Search
             Analyser.SaveTxt.Text = Save
             Analyser.GoBut.PerformClick()
         Finally
+            Reader.Dispose()
             Analyser.Dispose()
         End Try
 
@@ -178,7 +181,7 @@ Public Class R20ToolsTests
 
     ''' <summary>
     ''' The entries are dd-MM-yy; the compiler runs in a month-first culture. A file that is no
-    ''' personality is logged and the run goes on.
+    ''' personality, and an element that can not be read, are logged and the run goes on.
     ''' </summary>
     <Fact>
     Public Sub TheHistoryCompilerReportsTheEntriesBetweenTheChosenDates()
@@ -187,6 +190,7 @@ Public Class R20ToolsTests
         WriteD4(Path.Combine(Search, "a.d4"), "Lamp A", {"05-03-24", "Inside A"}, {"20-03-24", "After"})
         WriteD4(Path.Combine(Search, "b.d4"), "Lamp B", {"12-03-24", "Inside B"})
         File.WriteAllText(Path.Combine(Search, "c.d4"), "no personality")
+        File.WriteAllText(Path.Combine(Search, "d.d4"), "<Fixture Name=""Lamp D""><Lens /></Fixture>")
 
         Dim Culture = CultureInfo.CurrentCulture
         Dim Compiler As New HistoryCompiler
@@ -208,7 +212,9 @@ Public Class R20ToolsTests
         Assert.Contains("<td>Inside B</td>", Html)
         Assert.DoesNotContain("After", Html)
         Dim Log = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(Report), "ErrorLog.txt"))
-        Assert.StartsWith("Error in c.d4: ", Assert.Single(Log))
+        Assert.Equal(2, Log.Length)
+        Assert.Contains(Log, Function(L) L.StartsWith("Error in c.d4: "))
+        Assert.Contains(Log, Function(L) L.StartsWith("Error in d.d4: ") AndAlso L.Contains("Lens"))
     End Sub
 
 End Class

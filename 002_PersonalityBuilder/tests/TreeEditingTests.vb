@@ -218,7 +218,16 @@ Public Class TreeEditingTests
             Wiz.FixtureTree.SelectedNode = Wiz.FixtureTree.Nodes(0)
             Dim Company = TypeDescriptor.GetProperties(Wiz.PropertyGrid.SelectedObject)("Company")
             Assert.Contains("Prototype", Company.Converter.GetStandardValues().Cast(Of String)())
+
+            ' A maker with no name of its own, whose empty name is not the shared empty string,
+            ' is offered under its ESTA name.
+            Dim Known = DirectCast(GetPrivate(Wiz, "_KnownManufacturerList"), ManufacturerList)
+            Known.AddManufacturer(32754, "Lamp Maker", String.Copy(""), "LMP")
+            Assert.Contains("Lamp Maker", Company.Converter.GetStandardValues().Cast(Of String)())
+            Assert.DoesNotContain("", Company.Converter.GetStandardValues().Cast(Of String)())
+            Assert.Equal("Lamp Maker", Known(Known.Count - 1))
         Finally
+            ManufacturerList.Manufacturers.RemoveAll(Function(M) M.EstaManufacturer = "Lamp Maker")
             Wiz.Dispose()
         End Try
     End Sub

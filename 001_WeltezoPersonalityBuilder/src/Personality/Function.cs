@@ -6,6 +6,7 @@ using System.Globalization;
 using System.Linq;
 using System.Xml;
 using System.Xml.XPath;
+using Weltezo.Personality.Builder.Extensions;
 using Weltezo.Personality.Converters;
 using Weltezo.Personality.FixtureResources;
 
@@ -210,6 +211,16 @@ namespace Weltezo.Personality
 
         [Browsable(false)]
         public SwatchResourceBinding SwatchImage { get; private set; }
+
+        /// <summary>
+        /// The function's tag in TagExtension, for callers that reach it late-bound.
+        /// </summary>
+        [Browsable(false)]
+        public object Tag
+        {
+            get { return this.GetTag(); }
+            set { this.SetTag(value); }
+        }
 
         internal void OnSwatchImageChanged()
         {
