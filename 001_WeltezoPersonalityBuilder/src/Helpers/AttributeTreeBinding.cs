@@ -237,7 +237,7 @@ namespace Weltezo.Personality.Builder.Helpers
             }
             else if (!String.IsNullOrEmpty(function.Swatch) && !function.SwatchImage.IsEmpty() && !swatchLookup.TryGetValue(function.SwatchImage.ResourceId, out lookupName) && function.SwatchImage.Resource != null)
             {
-                var serializedResource = (FixtureResourceItem)function.SwatchImage.Resource;
+                var serializedResource = function.SwatchImage.Resource;
                 icon = new Bitmap(new MemoryStream(serializedResource.Data));
                 lookupName = AddIcon(icon);
                 swatchLookup[function.SwatchImage.ResourceId] = lookupName;

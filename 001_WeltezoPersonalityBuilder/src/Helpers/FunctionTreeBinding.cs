@@ -53,7 +53,7 @@ namespace Weltezo.Personality.Builder.Helpers
             if (Data is Function)
             {
                 // Example: Id 3, Name "Red" gives "3) Red".
-                return string.Format("{0}) {1}", ((Function)Data).Id.ToString(), ((FixtureElement)(Function)Data).Name);
+                return string.Format("{0}) {1}", ((Function)Data).Id.ToString(), ((Function)Data).Name);
             }
 
             return base.FormatTitle();
