@@ -138,7 +138,7 @@ namespace Weltezo.Personality.Builder.Editors
 			return mapping;
 		}
 
-		new public ListViewItem GetItemAt(int x, int y)
+		public ListViewItem GetItemAt(int x, int y)
 		{
 			return swatchList.GetItemAt(x, y);
 		}
