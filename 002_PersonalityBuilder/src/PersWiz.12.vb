@@ -324,7 +324,7 @@ Finished:
                             If Func IsNot Nothing Then
                                 ' A condition on this wheel at Full for the chosen rotation
                                 ' function limits the palettes to that condition's functions.
-                                Cond = Attr.Conditions.FirstOrDefault(Function(c) c.Function_ Is RotFunc AndAlso c.Value = Level.Full)
+                                Cond = Attr.Conditions.FirstOrDefault(Function(c) c.Function Is RotFunc AndAlso c.Value = Level.Full)
                             End If
                         End If
 

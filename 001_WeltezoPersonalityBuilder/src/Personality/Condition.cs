@@ -97,7 +97,7 @@ namespace Weltezo.Personality.Conditions
         /// The function named by the first term of If; null when it is not found.
         /// </summary>
         [Browsable(false)]
-        public Function Function_
+        public Function Function
         {
             get
             {
