@@ -1,5 +1,6 @@
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Linq;
 using System.Windows.Forms;
 using Weltezo.Personality.Builder.Extensions;
 using Weltezo.Personality.Builder.Helpers;
@@ -24,7 +25,7 @@ namespace Weltezo.Personality.Builder.Tests
 
             ((IBindingList)wrapper).ApplySort(TypeDescriptor.GetProperties(typeof(Row))["Name"], ListSortDirection.Ascending);
 
-            Assert.Equal(new[] { "Beam", "Ch1", "Ch9", "Ch10" }, System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Select(wrapper, r => r.Name)));
+            Assert.Equal(new[] { "Beam", "Ch1", "Ch9", "Ch10" }, wrapper.Select(r => r.Name).ToArray());
         }
 
         [Fact]
