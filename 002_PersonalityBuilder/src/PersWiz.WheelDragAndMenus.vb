@@ -564,15 +564,15 @@ Partial Public Class PersWiz
                                                                                                                      WMGobo_23.DragDrop, _
                                                                                                                      WMTilt.DragDrop, WMPan.DragDrop, WMDimmer.DragDrop
 
-        Dim asadrip As Weltezo.Personality.WheelElement
+        Dim DroppedElement As Weltezo.Personality.WheelElement
 
         ' The drag data may hold either type, so an Attribute is tried first and a ModeAttribute
         ' second. Both are handled as a WheelElement.
-        asadrip = e.Data.GetData(GetType(Weltezo.Personality.Attribute))
+        DroppedElement = e.Data.GetData(GetType(Weltezo.Personality.Attribute))
 
-        If asadrip Is Nothing Then asadrip = e.Data.GetData(GetType(Weltezo.Personality.ModeAttribute))
+        If DroppedElement Is Nothing Then DroppedElement = e.Data.GetData(GetType(Weltezo.Personality.ModeAttribute))
 
-        If Not asadrip Is Nothing Then
+        If Not DroppedElement Is Nothing Then
 
 
             Dim iPage As Integer
@@ -622,7 +622,7 @@ Partial Public Class PersWiz
                     iAttr = Val(Mid(sender.Name, Len(sender.Name), 1))
             End Select
 
-            MoveDiamondMapping(asadrip, iPage, sAttr, iAttr)
+            MoveDiamondMapping(DroppedElement, iPage, sAttr, iAttr)
 
             ' The page control follows the page the element was dropped on, including a page
             ' picked by Shift or a held digit key.
@@ -861,13 +861,13 @@ Partial Public Class PersWiz
 
 
     Private Sub WMUnassigned_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles WMUnassigned.DragDrop
-        Dim asadrip As Weltezo.Personality.WheelElement
-        asadrip = e.Data.GetData(GetType(Weltezo.Personality.Attribute))
-        If asadrip Is Nothing Then asadrip = e.Data.GetData(GetType(Weltezo.Personality.ModeAttribute))
-        If Not asadrip Is Nothing Then
+        Dim DroppedElement As Weltezo.Personality.WheelElement
+        DroppedElement = e.Data.GetData(GetType(Weltezo.Personality.Attribute))
+        If DroppedElement Is Nothing Then DroppedElement = e.Data.GetData(GetType(Weltezo.Personality.ModeAttribute))
+        If Not DroppedElement Is Nothing Then
             ' Dropping on the unassigned list clears the wheel instead of calling
             ' MoveDiamondMapping, so no page or index is involved.
-            asadrip.Wheel = String.Empty
+            DroppedElement.Wheel = String.Empty
             LoadWheelMapping()
             LoadPearlWheelMapping()
         End If
