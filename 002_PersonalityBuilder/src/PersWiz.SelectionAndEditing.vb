@@ -105,7 +105,7 @@ Partial Public Class PersWiz
     End Sub
     Private Sub ModesList_ReturnKey(sender As Object, e As KeyPressEventArgs) Handles ModesList.KeyPress
         ' ChrW(13) is Enter, which adds the item the same way a double click does.
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             AddToTree(FixtureTree.SelectedNode, sender.FocusedItem.Data)
         End If
     End Sub

@@ -582,8 +582,8 @@ Partial Public Class PersWiz
                 ' Holding a digit key 1 to 9 while dropping picks that page directly. KeyCode 49
                 ' to 57 are the top-row digit keys, so holding 3 (51) gives page 51 - 48 = 3.
                 ' Shift takes precedence and gives the page after the one shown.
-                If _HeldKeyPress >= 49 And _HeldKeyPress <= 57 Then
-                    iPage = _HeldKeyPress - 48
+                If _HeldKeyPress >= Keys.D1 And _HeldKeyPress <= Keys.D9 Then
+                    iPage = _HeldKeyPress - Keys.D0
                 Else
                     iPage = WMPage.Value
                 End If
