@@ -114,11 +114,11 @@ Partial Public Class PersWiz
             If _TreeDragOverNode IsNot Nothing Then
                 _TreeDragOverNode.BackColor = _TreeDragOverColor
             End If
-            Dim tmpnode As FixtureNode = FixtureTree.GetNodeAt(FixtureTree.PointToClient(New Point(e.X, e.Y)))
-            Dim NewNode, node As FixtureNode
+            Dim TargetNode As FixtureNode = FixtureTree.GetNodeAt(FixtureTree.PointToClient(New Point(e.X, e.Y)))
+            Dim OldParentNode, NewParentNode As FixtureNode
 
             'Check if this is a supported rearrange action
-            If DragDropHelper.ProcessDrop(e, tmpnode) Then
+            If DragDropHelper.ProcessDrop(e, TargetNode) Then
                 Exit Sub
             End If
 
@@ -127,12 +127,12 @@ Partial Public Class PersWiz
             ' objects, then a Mode, then a tree node. Only the first match is handled.
             If TryGetDragData(e.Data, GetType(ListView.SelectedListViewItemCollection), Data, False) Then
                 For Each Template As TemplateListItem In DirectCast(Data, ListView.SelectedListViewItemCollection)
-                    AddToTree(tmpnode, Template.Data)
+                    AddToTree(TargetNode, Template.Data)
                 Next
 
             ElseIf TryGetDragData(e.Data, GetType(List(Of Object)), Data, False) Then
                 For Each SelectedItem In DirectCast(Data, List(Of Object))
-                    AddToTree(tmpnode, SelectedItem)
+                    AddToTree(TargetNode, SelectedItem)
                 Next
 
 
@@ -141,14 +141,14 @@ Partial Public Class PersWiz
                 ' flags come from the same checkbox.
                 Dim SourceNode As Mode = e.Data.GetData(GetType(Weltezo.Personality.Mode))
                 Dim DestinationNode As Mode = Nothing
-                If TypeOf tmpnode.Data Is Weltezo.Personality.Mode Then
-                    DestinationNode = tmpnode.Data
+                If TypeOf TargetNode.Data Is Weltezo.Personality.Mode Then
+                    DestinationNode = TargetNode.Data
                 End If
 
                 If SourceNode IsNot Nothing AndAlso DestinationNode IsNot Nothing Then
 
                     DestinationNode.AddCell(SourceNode.Name, CellTabAttributeLinkCheck.Checked, CellTabAttributeLinkCheck.Checked)
-                    tmpnode.Expand()
+                    TargetNode.Expand()
                 End If
             ElseIf e.Data.GetDataPresent(GetType(FixtureNode)) Then
 
@@ -158,65 +158,65 @@ Partial Public Class PersWiz
                 ' A function with no parent is not inside any attribute yet, so it is added as a
                 ' new entry instead of being moved.
                 If SourceNode IsNot Nothing AndAlso SourceNode.Parent Is Nothing Then
-                    AddToTree(tmpnode, SourceNode)
+                    AddToTree(TargetNode, SourceNode)
                 Else
 
                     Dim DragNode As FixtureNode = e.Data.GetData(GetType(FixtureNode))
                     ' A function dropped on another function means a reorder. Every selected
                     ' function is moved, not only the dragged node.
-                    If (tmpnode.Type = DragNode.Type) And (DragNode.Type = "Function") And (tmpnode IsNot DragNode) Then
-                        node = tmpnode.Parent
-                        Dim FuncAttrib As Weltezo.Personality.Attribute = CType(tmpnode.Data, [Function]).Parent
+                    If (TargetNode.Type = DragNode.Type) And (DragNode.Type = "Function") And (TargetNode IsNot DragNode) Then
+                        NewParentNode = TargetNode.Parent
+                        Dim FuncAttrib As Weltezo.Personality.Attribute = CType(TargetNode.Data, [Function]).Parent
 
                         For Each SelectedFunction In _FixtureTreeSelected.OfType(Of [Function])
 
                             ' Takes the tree parent before anything moves, so condition membership
                             ' can be changed when the old and new parents differ.
-                            NewNode = SelectedFunction.GetTag().Parent
-                            CType(SelectedFunction.Parent, Weltezo.Personality.Attribute).Functions.Move(SelectedFunction, FuncAttrib.Functions.IndexOf(CType(tmpnode.Data, [Function])))
-                            If node IsNot NewNode Then
-                                If NewNode.Type = "Condition" Then
-                                    NewNode.Data.Remove(SelectedFunction)
+                            OldParentNode = SelectedFunction.GetTag().Parent
+                            CType(SelectedFunction.Parent, Weltezo.Personality.Attribute).Functions.Move(SelectedFunction, FuncAttrib.Functions.IndexOf(CType(TargetNode.Data, [Function])))
+                            If NewParentNode IsNot OldParentNode Then
+                                If OldParentNode.Type = "Condition" Then
+                                    OldParentNode.Data.Remove(SelectedFunction)
                                 End If
-                                If node.Type = "Condition" Then
-                                    node.Data.Add(SelectedFunction)
+                                If NewParentNode.Type = "Condition" Then
+                                    NewParentNode.Data.Add(SelectedFunction)
                                 End If
                             End If
                         Next
 
                         ' Positions in the attribute have changed, so the ids are reassigned.
-                        tmpnode.Data.Parent.AutoAssignIds()
-                    ElseIf (tmpnode IsNot DragNode.Parent) Then
+                        TargetNode.Data.Parent.AutoAssignIds()
+                    ElseIf (TargetNode IsNot DragNode.Parent) Then
 
                         ' Holding Alt adds the dragged data through AddToTree instead of moving
                         ' the selection.
                         If (ModifierKeys = Keys.Alt) Then
-                            AddToTree(tmpnode, DragNode.Data)
-                        ElseIf (tmpnode.Type = "Condition") Or (tmpnode.Type = "Attribute") Then
+                            AddToTree(TargetNode, DragNode.Data)
+                        ElseIf (TargetNode.Type = "Condition") Or (TargetNode.Type = "Attribute") Then
 
-                            node = tmpnode
+                            NewParentNode = TargetNode
                             ' For each selected function, the old condition drops it and the new
                             ' condition gains it. When the target is an attribute, the function
                             ' also moves between the attributes' Functions lists.
                             For Each selectedFunction In _FixtureTreeSelected
                                 If TypeOf (selectedFunction) Is [Function] Then
                                     Dim DraggedFunc As [Function] = CType(selectedFunction, [Function])
-                                    NewNode = DraggedFunc.GetTag.Parent
+                                    OldParentNode = DraggedFunc.GetTag.Parent
 
 
-                                    If NewNode.Type = "Condition" Then
-                                        NewNode.Data.Remove(DraggedFunc)
+                                    If OldParentNode.Type = "Condition" Then
+                                        OldParentNode.Data.Remove(DraggedFunc)
                                     End If
-                                    If node.Type = "Condition" Then
-                                        node.Data.Add(DraggedFunc)
+                                    If NewParentNode.Type = "Condition" Then
+                                        NewParentNode.Data.Add(DraggedFunc)
                                     End If
 
-                                    If tmpnode.Type = "Attribute" Then
+                                    If TargetNode.Type = "Attribute" Then
                                         ' The IndexOf check stops a function from being added
                                         ' twice when it already belongs to the target attribute.
-                                        If tmpnode.Data.Functions.IndexOf(DraggedFunc) = -1 Then
+                                        If TargetNode.Data.Functions.IndexOf(DraggedFunc) = -1 Then
                                             CType(DraggedFunc.Parent, Weltezo.Personality.Attribute).Functions.Remove(DraggedFunc)
-                                            tmpnode.Data.Functions.Add(DraggedFunc)
+                                            TargetNode.Data.Functions.Add(DraggedFunc)
                                         End If
                                     End If
 
@@ -224,8 +224,8 @@ Partial Public Class PersWiz
                                     ' Detaches the node first. A TreeNode can have only one
                                     ' parent, and adding one that is still in a tree throws.
                                     DraggedFunc.GetTag.Remove()
-                                    tmpnode.Nodes.Add(DraggedFunc.GetTag())
-                                    tmpnode.Expand()
+                                    TargetNode.Nodes.Add(DraggedFunc.GetTag())
+                                    TargetNode.Expand()
                                 End If
                             Next
 
