@@ -118,8 +118,6 @@ Partial Public Class PersWiz
         Dim parentNode As TreeNode
         Dim nodeIndex As Integer = -1
 
-        Dim node As TreeNode
-
         ' Make a note of where we are in the tree so we can move the selection to the right place
         If Not FixtureTree.SelectedNode Is Nothing Then
             nodeIndex = FixtureTree.SelectedNode.Index()
