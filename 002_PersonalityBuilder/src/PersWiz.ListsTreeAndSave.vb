@@ -491,13 +491,13 @@ Partial Public Class PersWiz
 
         'Get the begin and end values
         Try
-            BeginValue = ResolutionConverter.ParseString(CType(Values(0), [Function]), AssignStart.Text)
+            BeginValue = ResolutionConverter.ParseString(Values(0), AssignStart.Text)
         Catch
             BeginValue = 0
         End Try
 
         Try
-            EndValue = ResolutionConverter.ParseString(CType(Values(0), [Function]), AssignEnd.Text)
+            EndValue = ResolutionConverter.ParseString(Values(0), AssignEnd.Text)
         Catch
             EndValue = MaxDMX
         End Try
@@ -541,9 +541,9 @@ Partial Public Class PersWiz
         ' For 255..0 over 4 functions the step is (0-255+3)\4-1 = -64, since \ truncates toward
         ' zero.
         If EndValue < StartValue Then
-            DiffValue = CInt(EndValue - StartValue + (Functions.Length - 1)) \ Functions.Length - 1
+            DiffValue = (EndValue - StartValue + (Functions.Length - 1)) \ Functions.Length - 1
         Else
-            DiffValue = CInt(EndValue - StartValue - (Functions.Length - 1)) \ Functions.Length + 1
+            DiffValue = (EndValue - StartValue - (Functions.Length - 1)) \ Functions.Length + 1
         End If
         Dim CS As Integer = StartValue
         For Each F As [Function] In Functions

@@ -190,7 +190,7 @@ Finished:
                     ' Only the first template named "RGB Standard" is used.
                     For Each StdTemplate As TemplateListItem In PalettesLst.Items
                         If StdTemplate.Text = "RGB Standard" Then
-                            For Each StdPaletteGroup As PaletteGroup In CType(StdTemplate.Data, Object).Palettes
+                            For Each StdPaletteGroup As PaletteGroup In StdTemplate.Data.Palettes
                                 NewPaletteGroup = New PaletteGroup(Fixture)
                                 NewPaletteGroup.Name = StdPaletteGroup.Name
                                 Attrs = New List(Of Weltezo.Personality.Attribute)
@@ -440,7 +440,7 @@ Finished:
         'search palette list for predefined palette
         For Each StdPaletteGroups As TemplateListItem In PalettesLst.Items
             If StdPaletteGroups.Text = PaletteName Then
-                For Each StdPaletteGroup As PaletteGroup In CType(StdPaletteGroups.Data, Object).Palettes
+                For Each StdPaletteGroup As PaletteGroup In StdPaletteGroups.Data.Palettes
                     NewPaletteGroup = New PaletteGroup(Fixture)
                     NewPaletteGroup.Name = StdPaletteGroup.Name
                     For Each OldPalette In StdPaletteGroup

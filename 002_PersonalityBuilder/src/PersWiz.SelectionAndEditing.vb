@@ -26,7 +26,7 @@ Partial Public Class PersWiz
         If Node.GetType Is GetType(FixtureNode) AndAlso FixtureTreeSelected(Node) Then
             _FixtureTreeSelected.Remove(Node.Data)
             Try
-                DirectCast(Node, TreeNode).BackColor = Color.White
+                Node.BackColor = Color.White
             Catch ex As Exception
                 ExceptionHandling.ExceptionManager.LogException(ex, Diagnostics.TraceEventType.Error)
                 MsgBox("NULL Tag Error", MsgBoxStyle.OkOnly, "Personality Builder")
@@ -56,16 +56,16 @@ Partial Public Class PersWiz
             ' FTClearSelected empties that list. Its index may belong to a different parent from
             ' the clicked node.
             Dim first As Integer = CInt(Weltezo.Personality.Builder.Extensions.TagExtension.GetTag(_FixtureTreeSelected(0)).Index)
-            Dim last As Integer = DirectCast(Node, TreeNode).Index
+            Dim last As Integer = Node.Index
             FTClearSelected()
             ' The step goes downwards when the click is above the anchor. For example, anchor 5
             ' and click 2 selects 5, 4, 3, 2.
             For i As Integer = first To last Step IIf(last < first, -1, 1)
                 ' Indices outside the clicked node's parent are skipped, so an anchor under
                 ' another parent only selects the part of the range that exists here.
-                If i < DirectCast(Node, TreeNode).Parent.GetNodeCount(False) And i >= 0 Then
-                    _FixtureTreeSelected.Add(DirectCast(DirectCast(DirectCast(Node, TreeNode).Parent.Nodes(i), FixtureNode).Data, Object))
-                    DirectCast(Node, TreeNode).Parent.Nodes(i).BackColor = Color.LightGray
+                If i < Node.Parent.GetNodeCount(False) And i >= 0 Then
+                    _FixtureTreeSelected.Add(DirectCast(Node.Parent.Nodes(i), FixtureNode).Data)
+                    Node.Parent.Nodes(i).BackColor = Color.LightGray
                 End If
             Next
         End If
