@@ -139,7 +139,7 @@ Partial Public Class PersWiz
 
     Private Sub ClearMapping()
 
-        Dim Addr() As String = {"Intensity", "Colour", "Gobo_1", "Gobo_2", "Colour_Mix", "Effect", "Beam", "Special", "Control"}
+        Dim Banks() As String = {"Intensity", "Colour", "Gobo_1", "Gobo_2", "Colour_Mix", "Effect", "Beam", "Special", "Control"}
         Dim Wheel As Integer
         Dim ctl As ListBox
 
@@ -154,13 +154,13 @@ Partial Public Class PersWiz
             ConList.Add(Contr)
         Next
 
-        For Each addr2 As String In Addr
+        For Each Bank As String In Banks
 
             For Wheel = 1 To 3
 
                 ' Names are built as WM, then the bank, then the wheel, for example WMGobo_12.
                 ' Names with no control are skipped.
-                ctl = CType(EvalControl(ConList, "WM" & addr2 & Wheel), ListBox)
+                ctl = CType(EvalControl(ConList, "WM" & Bank & Wheel), ListBox)
                 If ctl IsNot Nothing Then
                     ctl.Items.Clear()
                 End If
@@ -317,8 +317,8 @@ Partial Public Class PersWiz
 
     Private Sub ClearPearlMapping()
 
-        Dim Addr As Integer
-        Dim Code As Integer
+        Dim Bank As Integer
+        Dim Wheel As Integer
 
         'Craete a List of Controls so we can access them as a collection to avoid poor performance from recursion when searching by name
         Dim ConList As New List(Of Control)
@@ -327,11 +327,11 @@ Partial Public Class PersWiz
         Next
 
         ' Clear all the possible spots
-        For Addr = 1 To 10
+        For Bank = 1 To 10
             ' Each bank on a page has two wheel lists, PWM_B1_W1 to PWM_B10_W2.
-            For Code = 1 To 2
-                If EvalControl(ConList, "PWM_B" & Addr & "_W" & Code) IsNot Nothing Then
-                    EvalControl(ConList, "PWM_B" & Addr & "_W" & Code).Items.Clear()
+            For Wheel = 1 To 2
+                If EvalControl(ConList, "PWM_B" & Bank & "_W" & Wheel) IsNot Nothing Then
+                    EvalControl(ConList, "PWM_B" & Bank & "_W" & Wheel).Items.Clear()
                 End If
             Next
         Next
