@@ -365,11 +365,11 @@ Partial Public Class PersWiz
 
     Private Sub LoadAttributeProperties(ByVal Attribute As Attribute)
 
-        Dim ID As New AttributeGroupConverter
+        Dim GroupConverter As New AttributeGroupConverter
         ' Assigning Nothing to an Integer gives 0.
-        Dim CS As Integer = Nothing
+        Dim GroupIndex As Integer = Nothing
 
-        CS = ID.ConvertToNumber(Attribute.Group)
+        GroupIndex = GroupConverter.ConvertToNumber(Attribute.Group)
 
         PropertyGrid.SelectedObject = Attribute
         CurrentProperty.Text = Attribute.Name
@@ -377,8 +377,8 @@ Partial Public Class PersWiz
         Picker.SelectedTab = FunctionTab
 
         ' -1 means the group has no picker entry, so the current selection is left as it is.
-        If ID.ConvertToNumber(Attribute.Group) <> -1 Then
-            FunctionPicker.SelectedIndex = CS
+        If GroupConverter.ConvertToNumber(Attribute.Group) <> -1 Then
+            FunctionPicker.SelectedIndex = GroupIndex
         End If
 
     End Sub
