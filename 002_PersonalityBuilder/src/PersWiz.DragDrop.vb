@@ -213,8 +213,7 @@ Partial Public Class PersWiz
                 Next
 
             Case "SwatchResourceBinding"
-                Dim tmp As SwatchResourceBinding = DirectCast(Item, SwatchResourceBinding)
-                CurrentNode.Data.SwatchImage.File = tmp.File
+                CurrentNode.Data.SwatchImage.File = DirectCast(Item, SwatchResourceBinding).File
 
         End Select
 
