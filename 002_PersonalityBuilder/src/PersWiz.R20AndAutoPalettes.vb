@@ -176,17 +176,17 @@ Finished:
                 ExtrapolatePalettes("RGB Standard")
             ElseIf Fixture.Attributes.Contains("Colour1") Then
                 'create colour palettes
-                Dim WhiteFound As Boolean = False
-                ' WhiteFound becomes True as soon as one Colour1 function has a colour other than
+                Dim ColourFound As Boolean = False
+                ' ColourFound becomes True as soon as one Colour1 function has a colour other than
                 ' "255,255,255" or "0,0,0". A wheel holding only those two colours gets no colour
                 ' palettes.
                 For Each Func In Fixture.LookupAttribute("Colour1").Functions
                     If Func.Colour <> "255,255,255" AndAlso Func.Colour <> "0,0,0" Then
-                        WhiteFound = True
+                        ColourFound = True
                         Exit For
                     End If
                 Next
-                If WhiteFound Then
+                If ColourFound Then
                     ' Only the first template named "RGB Standard" is used.
                     For Each StdTemplate As TemplateListItem In PalettesLst.Items
                         If StdTemplate.Text = "RGB Standard" Then
