@@ -271,7 +271,7 @@ Partial Public Class PersWiz
             InfoDisplay.LoadDMXValues(ValuesGrd, Nothing)
             FixtureTree.Refresh()
             FixtureItem.Expand()
-            Dim tmpNode As TreeNode = FixtureItem
+            Dim FoundNode As TreeNode = FixtureItem
 
             ' Restores the earlier selection by walking the old FullPath one segment at a time
             ' from the new root. Matching is by node text. At the first segment with no matching
@@ -290,9 +290,9 @@ Partial Public Class PersWiz
                         curSelect = String.Empty
                     End If
 
-                    For Each NextNode As TreeNode In tmpNode.Nodes
+                    For Each NextNode As TreeNode In FoundNode.Nodes
                         If NextNode.Text = NextStep Then
-                            tmpNode = NextNode
+                            FoundNode = NextNode
                             ' Continue Do moves to the next segment and skips the Exit Do below,
                             ' which runs only when no child matched.
                             Continue Do
@@ -301,7 +301,7 @@ Partial Public Class PersWiz
                     Exit Do
                 Loop
             End If
-            FixtureTree.SelectedNode = tmpNode
+            FixtureTree.SelectedNode = FoundNode
 
             'Add to swatch editor
             SwatchEditor.Personality = Fixture
