@@ -271,7 +271,7 @@ Partial Public Class PersWiz
             InfoDisplay.LoadDMXValues(ValuesGrd, Nothing)
             FixtureTree.Refresh()
             FixtureItem.Expand()
-            Dim tmpNode As TreeNode = FixtureItem
+            Dim FoundNode As TreeNode = FixtureItem
 
             ' Restores the earlier selection by walking the old FullPath one segment at a time
             ' from the new root. Matching is by node text. At the first segment with no matching
@@ -290,9 +290,9 @@ Partial Public Class PersWiz
                         curSelect = String.Empty
                     End If
 
-                    For Each NextNode As TreeNode In tmpNode.Nodes
+                    For Each NextNode As TreeNode In FoundNode.Nodes
                         If NextNode.Text = NextStep Then
-                            tmpNode = NextNode
+                            FoundNode = NextNode
                             ' Continue Do moves to the next segment and skips the Exit Do below,
                             ' which runs only when no child matched.
                             Continue Do
@@ -301,7 +301,7 @@ Partial Public Class PersWiz
                     Exit Do
                 Loop
             End If
-            FixtureTree.SelectedNode = tmpNode
+            FixtureTree.SelectedNode = FoundNode
 
             'Add to swatch editor
             SwatchEditor.Personality = Fixture
@@ -491,13 +491,13 @@ Partial Public Class PersWiz
 
         'Get the begin and end values
         Try
-            BeginValue = ResolutionConverter.ParseString(CType(Values(0), [Function]), AssignStart.Text)
+            BeginValue = ResolutionConverter.ParseString(Values(0), AssignStart.Text)
         Catch
             BeginValue = 0
         End Try
 
         Try
-            EndValue = ResolutionConverter.ParseString(CType(Values(0), [Function]), AssignEnd.Text)
+            EndValue = ResolutionConverter.ParseString(Values(0), AssignEnd.Text)
         Catch
             EndValue = MaxDMX
         End Try
@@ -541,9 +541,9 @@ Partial Public Class PersWiz
         ' For 255..0 over 4 functions the step is (0-255+3)\4-1 = -64, since \ truncates toward
         ' zero.
         If EndValue < StartValue Then
-            DiffValue = CInt(EndValue - StartValue + (Functions.Length - 1)) \ Functions.Length - 1
+            DiffValue = (EndValue - StartValue + (Functions.Length - 1)) \ Functions.Length - 1
         Else
-            DiffValue = CInt(EndValue - StartValue - (Functions.Length - 1)) \ Functions.Length + 1
+            DiffValue = (EndValue - StartValue - (Functions.Length - 1)) \ Functions.Length + 1
         End If
         Dim CS As Integer = StartValue
         For Each F As [Function] In Functions
