@@ -115,8 +115,8 @@ Public Class FuncChooseDlg
         FuncListItem.Tag = [Func]
         ' Assumes the function's parent is an Attribute. The five sub-items follow the column
         ' order, and AddNameMapping reads items 3 and 4 back.
-        FuncListItem.SubItems.Add(DirectCast(Func, FixtureElement).Parent.Name)
-        FuncListItem.SubItems.Add(DirectCast(DirectCast(Func, FixtureElement).Parent, Attribute).Group)
+        FuncListItem.SubItems.Add(Func.Parent.Name)
+        FuncListItem.SubItems.Add(DirectCast(Func.Parent, Attribute).Group)
         If [Func].Display.Type = DisplayTextFormat.None Then
             FuncListItem.SubItems.Add("")
         Else

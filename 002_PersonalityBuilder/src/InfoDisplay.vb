@@ -150,11 +150,11 @@ Module InfoDisplay
 		Public Property LocateValue As Integer
 			Get
 				Select Case _LocateType
-					Case LocateShow.Clear : Return CType(_Attribute.ClearAt, Integer)
-					Case LocateShow.Highlight : Return CType(_Attribute.HighlightAt, Integer)
-					Case LocateShow.Lowlight : Return CType(_Attribute.LowlightAt, Integer)
-					Case LocateShow.PowerOn : Return CType(_Attribute.PowerOnAt, Integer)
-					Case Else : Return CType(_Attribute.LocateAt, Integer)
+					Case LocateShow.Clear : Return _Attribute.ClearAt
+					Case LocateShow.Highlight : Return _Attribute.HighlightAt
+					Case LocateShow.Lowlight : Return _Attribute.LowlightAt
+					Case LocateShow.PowerOn : Return _Attribute.PowerOnAt
+					Case Else : Return _Attribute.LocateAt
 				End Select
 			End Get
 			Set (value As Integer)
@@ -201,7 +201,7 @@ Module InfoDisplay
 				If (Not Func Is Nothing) Then
 					' The function's parent element supplies the resolution used to format the
 					' DMX number.
-					Return ResolutionConverter.MakeString( CType(Func,FixtureElement).Parent, PersonalityHelper.FindDMX(Func, LocateValue, False))
+					Return ResolutionConverter.MakeString( Func.Parent, PersonalityHelper.FindDMX(Func, LocateValue, False))
 				Else
 					Return "Error"
 				End If
