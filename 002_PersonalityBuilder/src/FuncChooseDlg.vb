@@ -110,22 +110,22 @@ Public Class FuncChooseDlg
     End Sub
 
     Private Sub AddFuncFound(ByVal ListView1 As System.Windows.Forms.ListView, ByVal Func As [Function])
-        Dim FuncListItem As ListViewItem = ListView1.Items.Add([Func].Name)
-        FuncListItem.Name = [Func].Name
-        FuncListItem.Tag = [Func]
+        Dim FuncListItem As ListViewItem = ListView1.Items.Add(Func.Name)
+        FuncListItem.Name = Func.Name
+        FuncListItem.Tag = Func
         ' Assumes the function's parent is an Attribute. The five sub-items follow the column
         ' order, and AddNameMapping reads items 3 and 4 back.
         FuncListItem.SubItems.Add(Func.Parent.Name)
         FuncListItem.SubItems.Add(DirectCast(Func.Parent, Attribute).Group)
-        If [Func].Display.Type = DisplayTextFormat.None Then
+        If Func.Display.Type = DisplayTextFormat.None Then
             FuncListItem.SubItems.Add("")
         Else
-            FuncListItem.SubItems.Add([Func].RangeStart & "~" & [Func].RangeEnd)
+            FuncListItem.SubItems.Add(Func.RangeStart & "~" & Func.RangeEnd)
         End If
-        If [Func].Colour Is Nothing Then
+        If Func.Colour Is Nothing Then
             FuncListItem.SubItems.Add("")
         Else
-            FuncListItem.SubItems.Add([Func].Colour)
+            FuncListItem.SubItems.Add(Func.Colour)
         End If
     End Sub
 

@@ -637,7 +637,7 @@ Module InfoDisplay
 		Private _ImageList As ImageList
 		Private _Func As ImageListIndexFunc
 		
-		Public Sub New(ByRef ImageList As ImageList, ByRef [Func] As ImageListIndexFunc)
+		Public Sub New(ByRef ImageList As ImageList, ByRef Func As ImageListIndexFunc)
 			MyBase.New()
 			Me._ImageList = ImageList
 			Me._Func = Func
