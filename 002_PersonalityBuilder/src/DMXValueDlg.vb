@@ -45,13 +45,12 @@ Public Class DMXValueDlg
         ' Value is clamped first because either control throws if given a value outside its range.
         ValueUD.Value = Value
         ValueTB.Value = Value
-        Dim OriginalValue As Integer = Value
 
         If (Me.ShowDialog() = DialogResult.OK) Then
             Return CInt(ValueUD.Value)
         Else
             ' Cancelling returns the clamped value, not the argument as passed.
-            Return OriginalValue
+            Return Value
         End If
 
     End Function
