@@ -144,12 +144,12 @@ Public Class Wizard
     Private Sub SelectedAttributesList_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SelectedAttributesList.MouseUp
 
         ' A fixed x of 10 finds the row even when the click lands in the 16-bit column.
-        Dim Itemmm As TemplateListItem = DirectCast(SelectedAttributesList.GetItemAt(10, e.Y), TemplateListItem)
-        If Itemmm IsNot Nothing Then
-            Dim SubItem As ListViewItem.ListViewSubItem = Itemmm.GetSubItemAt(e.X, e.Y)
+        Dim ClickedItem As TemplateListItem = DirectCast(SelectedAttributesList.GetItemAt(10, e.Y), TemplateListItem)
+        If ClickedItem IsNot Nothing Then
+            Dim SubItem As ListViewItem.ListViewSubItem = ClickedItem.GetSubItemAt(e.X, e.Y)
             ' Only the second subitem, the 16-bit cell, toggles; clicks on the name column do not.
-            If SubItem IsNot Nothing AndAlso Itemmm.SubItems.IndexOf(SubItem) = 1 Then
-                Itemmm.Data.MaxResolution = IIf(Itemmm.Data.MaxResolution = ResolutionValues.Bits8, ResolutionValues.Bits16, ResolutionValues.Bits8)
+            If SubItem IsNot Nothing AndAlso ClickedItem.SubItems.IndexOf(SubItem) = 1 Then
+                ClickedItem.Data.MaxResolution = IIf(ClickedItem.Data.MaxResolution = ResolutionValues.Bits8, ResolutionValues.Bits16, ResolutionValues.Bits8)
                 ' DrawSubItem draws the cell from MaxResolution, not from this text.
                 SubItem.Text = String.Empty
             End If
