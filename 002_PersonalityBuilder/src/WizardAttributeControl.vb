@@ -77,18 +77,18 @@ Public Class WizardAttributeControl
                     ' A fixed en-GB culture makes parsing of the colour string independent of the
                     ' machine's regional settings.
                     Dim col As Color = ColourConv.ConvertFromString(Nothing, New System.Globalization.CultureInfo("en-GB"), f.Colour)
-                    Dim redImage As New Bitmap(16, 16)
+                    Dim swatchImage As New Bitmap(16, 16)
 
                     ' Fills pixels 2 to 13 of the 16x16 bitmap, giving a 12x12 swatch inside a
                     ' 2-pixel unpainted, transparent border.
-                    For X = 2 To redImage.Width - 3
-                        For Y = 2 To redImage.Height - 3
-                            redImage.SetPixel(X, Y, col)
+                    For X = 2 To swatchImage.Width - 3
+                        For Y = 2 To swatchImage.Height - 3
+                            swatchImage.SetPixel(X, Y, col)
                         Next
                     Next
 
                     ' No pixel matches the Transparent mask colour, so a white swatch stays white.
-                    Dim index As Integer = ColourImages.Images.Add(redImage, Color.Transparent)
+                    Dim index As Integer = ColourImages.Images.Add(swatchImage, Color.Transparent)
                     NewItem.ImageIndex = index
 
                 End If
