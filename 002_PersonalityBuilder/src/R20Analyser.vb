@@ -188,7 +188,7 @@ Public Class R20Analyser
         Dim YellowLine As String = ""
         Dim cLine As String = ""
         Dim bLine As String = ""
-        Dim aLine As String = ""
+        Dim dLine As String = ""
         Dim tLine As String = ""
         Dim uLine As String = ""
         Dim vLine As String = ""
@@ -243,7 +243,7 @@ Public Class R20Analyser
             YellowLine = "  --"
             cLine = "  --"
             bLine = "  --"
-            aLine = "  --"
+            dLine = "  --"
             tLine = "  --"
             uLine = "  --"
             vLine = "  --"
@@ -311,7 +311,7 @@ Public Class R20Analyser
                     ElseIf Type = "D" Then
                         If Not InStr(Name, "Yellow") Then
                             Display = True
-                            aLine = "Y (" & ChannelString & ")"
+                            dLine = "Y (" & ChannelString & ")"
                         End If
                     ElseIf Type = "T" Then
                         If Not InStr(Name, "Red") Then
@@ -370,7 +370,7 @@ Public Class R20Analyser
                 FileCount += 1
                 ' PadRight never truncates, so names longer than 12 characters push the later
                 ' columns out of line.
-                AnalyseInfo(0).WriteLine("| " & TheFile.Name.PadRight(12) & " | " & FileCount.ToString.PadRight(5) & " | " & RedLine.PadRight(6) & " | " & GreenLine.PadRight(6) & " | " & BlueLine.PadRight(6) & " | " & CyanLine.PadRight(6) & " | " & MagentaLine.PadRight(7) & " | " & YellowLine.PadRight(6) & " | " & bLine.PadRight(6) & " | " & cLine.PadRight(6) & " | " & aLine.PadRight(6) & " | " & tLine.PadRight(6) & " | " & uLine.PadRight(6) & " | " & vLine.PadRight(6) & " | " & Dupe.PadRight(6) & " |")
+                AnalyseInfo(0).WriteLine("| " & TheFile.Name.PadRight(12) & " | " & FileCount.ToString.PadRight(5) & " | " & RedLine.PadRight(6) & " | " & GreenLine.PadRight(6) & " | " & BlueLine.PadRight(6) & " | " & CyanLine.PadRight(6) & " | " & MagentaLine.PadRight(7) & " | " & YellowLine.PadRight(6) & " | " & bLine.PadRight(6) & " | " & cLine.PadRight(6) & " | " & dLine.PadRight(6) & " | " & tLine.PadRight(6) & " | " & uLine.PadRight(6) & " | " & vLine.PadRight(6) & " | " & Dupe.PadRight(6) & " |")
             End If
             FilesLeft -= 1
             ProgressBar.Value = ProgressBar.Maximum - FilesLeft
