@@ -104,7 +104,7 @@ Partial Public Class PersWiz
         AddToTree(FixtureTree.SelectedNode, sender.FocusedItem.Data)
     End Sub
     Private Sub ModesList_ReturnKey(sender As Object, e As KeyPressEventArgs) Handles ModesList.KeyPress
-        ' ChrW(13) is Enter, which adds the item the same way a double click does.
+        ' Enter adds the item the same way a double click does.
         If e.KeyChar = ChrW(Keys.Enter) Then
             AddToTree(FixtureTree.SelectedNode, sender.FocusedItem.Data)
         End If
