@@ -313,7 +313,8 @@ Partial Public Class PersWiz
             ' The match is on the short type name without its namespace.
             Select Case ThisNode.Data.GetType.Name
                 Case "Fixture"
-                    e.CancelEdit = False
+                    ' The branches hold the fixture too; only the root renames it.
+                    e.CancelEdit = ThisNode.Type <> "Root"
                 Case "Condition"
                     e.CancelEdit = False
                 Case "Mode"

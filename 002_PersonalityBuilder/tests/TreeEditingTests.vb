@@ -203,6 +203,8 @@ Public Class TreeEditingTests
             Dim Dimmer = AddAttribute(Wiz, "Dimmer")
             NodeOf(TheFixture(Wiz).Manual).BeginEdit()
             Assert.False(Wiz.FixtureTree.Controls.OfType(Of TextBox)().Single().Visible)
+            NodeOf(TheFixture(Wiz).Attributes).BeginEdit()
+            Assert.False(Wiz.FixtureTree.Controls.OfType(Of TextBox)().Single().Visible)
 
             NodeOf(Dimmer).BeginEdit()
             Assert.True(Wiz.FixtureTree.Controls.OfType(Of TextBox)().Single().Visible)
